@@ -11,12 +11,6 @@ Partial Public Class UC1
     Implements IModulePropAPI
 
     ''' <summary>
-    ''' Only row 1 is read here. Columns 1 to 12 each turn on one field check, and only when the
-    ''' entry equals the string "True". Nothing or any other text leaves that check off.
-    ''' </summary>
-    Dim m_options(,) As String
-
-    ''' <summary>
     ''' Returns 1 when duplicatedItem was removed, 2 when an error reached ProcError, and 0
     ''' otherwise: fields differ, wrong item types, or an unreadable contact. Only
     ''' duplicatedItem is removed; item is kept.

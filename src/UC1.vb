@@ -72,6 +72,7 @@ Partial Public Class UC1
     ''' means success; 32 or less is an error code.
     ''' </summary>
     Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    Private Const SW_SHOWNORMAL As Integer = 1
 
     ''' <summary>
     ''' Each item type numbers its options from 1. The code 1 means email subject, contact first
