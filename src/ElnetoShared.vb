@@ -44,11 +44,10 @@ Namespace Global.ElnetoShared
             Return ""
         End Function
 
-        ''' <summary>Gives the page and its controls the system's dialog colours and font.</summary>
+        ''' <summary>Gives the page and its controls the system's dialog colours.</summary>
         Public Shared Sub YSUtil_SetTheme(ByVal page As Control)
             page.BackColor = SystemColors.Control
             page.ForeColor = SystemColors.ControlText
-            page.Font = SystemFonts.MessageBoxFont
         End Sub
 
         Public Shared Sub YSUtil_DestroyComObject(ByVal comObject As Object)
