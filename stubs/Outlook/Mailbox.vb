@@ -77,6 +77,8 @@ Public Class [NameSpace]
         Using dialog As New Form With {.Text = "Select Folder", .Width = 320, .Height = 400,
                 .StartPosition = FormStartPosition.CenterScreen, .MinimizeBox = False, .MaximizeBox = False}
             Dim tree As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
+            Dim chosen As MAPIFolder = Nothing
+            AddHandler tree.AfterSelect, Sub(sender, e) chosen = CType(e.Node.Tag, MAPIFolder)
             AddNodes(tree.Nodes, Folders)
             tree.ExpandAll()
             Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 34, .FlowDirection = FlowDirection.RightToLeft}
@@ -86,10 +88,7 @@ Public Class [NameSpace]
             dialog.Controls.AddRange({tree, buttons})
             dialog.AcceptButton = ok
             dialog.CancelButton = cancel
-            If dialog.ShowDialog() = DialogResult.OK AndAlso tree.SelectedNode IsNot Nothing Then
-                Return CType(tree.SelectedNode.Tag, MAPIFolder)
-            End If
-            Return Nothing
+            Return If(dialog.ShowDialog() = DialogResult.OK, chosen, Nothing)
         End Using
     End Function
 
