@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Xml.Linq
 Imports C1.Win.C1Command
 Imports ElnetoInterfaceEngine
 Imports Outlook = Microsoft.Office.Interop.Outlook
@@ -125,6 +126,20 @@ Public Class PageHarness
             Return m_answers.Count
         End Get
     End Property
+
+    ''' <summary>The given attribute of each item left in a folder of the saved mailbox file, in order.</summary>
+    Public Function Remaining(ByVal folderName As String, Optional ByVal attribute As String = "Subject") As String
+        Dim folder As XElement = XDocument.Load(MailboxPath).Descendants("Folder").Single(Function(f) CStr(f.Attribute("Name")) = folderName)
+        Return String.Join(",", folder.Elements().Where(Function(e) e.Name <> "Folder").Select(Function(e) CStr(e.Attribute(attribute))))
+    End Function
+
+    ''' <summary>Chooses one folder on the selected tab and applies, as a user does before Remove Now.</summary>
+    Public Sub ScanFolder(ByVal tab As Integer, ByVal folderName As String)
+        Tabs.SelectedIndex = tab
+        ChooseFolders(folderName)
+        Click("cmdChooseFolder" & (tab + 1))
+        CType(Page, IModulePropAPI).Apply()
+    End Sub
 
     Private Shared Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
         Return nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(AllNodes(n.Nodes)))
