@@ -133,12 +133,13 @@ Public Class PageHarness
         Return String.Join(",", folder.Elements().Where(Function(e) e.Name <> "Folder").Select(Function(e) CStr(e.Attribute(attribute))))
     End Function
 
-    ''' <summary>Chooses one folder on the selected tab and applies, as a user does before Remove Now.</summary>
+    ''' <summary>Chooses one folder on the tab and applies, as a user does before Remove Now; Dialogs starts anew.</summary>
     Public Sub ScanFolder(ByVal tab As Integer, ByVal folderName As String)
         Tabs.SelectedIndex = tab
         ChooseFolders(folderName)
         Click("cmdChooseFolder" & (tab + 1))
         CType(Page, IModulePropAPI).Apply()
+        Dialogs.Clear()
     End Sub
 
     Private Shared Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)

@@ -1,0 +1,115 @@
+Imports ElnetoInterfaceEngine
+Imports Xunit
+
+''' <summary>The checks that stop or bound a Remove Now run, and the trial and demo limits.</summary>
+Public Class RemoveRuleTests
+
+    Private Shared ReadOnly Bundle As String() = {"DuplicateEliminatorBundle"}
+    Private Const TrialNote As String = "Eliminate Duplicates: Note: The trial mode will only remove 100 duplicates."
+
+    Private Shared Function LimitMessage() As String
+        Return PageHarness.LangString(101) & ": " & PageHarness.LangString(99) & "100" & PageHarness.LangString(100)
+    End Function
+
+    ''' <summary>Sets the Advanced tab's boxes as a user types them, leaving each box, then applies.</summary>
+    Private Shared Sub SetAdvanced(ByVal harness As PageHarness, ByVal maxDuplicates As String, ByVal seconds As String)
+        harness.Find(Of TextBox)("txtMaxDuplicatesEx").Text = maxDuplicates
+        harness.Find(Of TextBox)("txtCompareWithinSeconds").Text = seconds
+        harness.Window.ValidateChildren()
+        CType(harness.Page, IModulePropAPI).Apply()
+    End Sub
+
+    Private Shared Sub RemoveEmails(ByVal harness As PageHarness, ByVal ParamArray answers As String())
+        For Each answer As String In answers
+            harness.Answer(answer)
+        Next
+        harness.Click("cmdDelete1")
+        Assert.Equal(0, harness.UnusedAnswers)
+    End Sub
+
+    <Fact>
+    Public Sub UnappliedChangesStopTheRun()
+        Using harness As New PageHarness("RemoveEmails.xml", Bundle)
+            harness.ScanFolder(0, "Inbox")
+            harness.Tick("chkBody", False)
+            RemoveEmails(harness, "OK", "OK")
+            Assert.Equal({TrialNote, "Eliminate Duplicates: You must click Apply in order to continue."}, harness.Dialogs)
+            Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NoFieldTickedCancelsTheRun()
+        Using harness As New PageHarness("RemoveEmails.xml", Bundle)
+            harness.ScanFolder(0, "Inbox")
+            For Each box As String In {"chkSubject", "chkBody", "chkAttachmentsCount", "chkSenderName", "chkImportance", "chkSentTime", "chkReceivedTime", "chkRecipientsName"}
+                harness.Tick(box, False)
+            Next
+            CType(harness.Page, IModulePropAPI).Apply()
+            RemoveEmails(harness, "OK", "OK", "No")
+            Assert.Equal(PageHarness.LangString(104) & ": " & PageHarness.LangString(107) & vbCrLf & PageHarness.LangString(108), harness.Dialogs(1))
+            Assert.Equal(PageHarness.LangString(98), harness.Find(Of Label)("lblFolderName1").Text)
+            Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MoveWithoutAMoveToFolderWarnsAndRemovesNothing()
+        Using harness As New PageHarness("RemoveEmails.xml", Bundle)
+            harness.Find(Of RadioButton)("optMove1").Checked = True
+            harness.ScanFolder(0, "Inbox")
+            RemoveEmails(harness, "OK", "OK")
+            Assert.Equal({TrialNote, PageHarness.LangString(91) & ": " & PageHarness.LangString(89) & vbNewLine & PageHarness.LangString(90)}, harness.Dialogs)
+            Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaximumDuplicatesStopsTheRun()
+        Using harness As New PageHarness("RemoveEmails.xml", Bundle)
+            harness.ScanFolder(0, "Inbox")
+            SetAdvanced(harness, "1", "0")
+            RemoveEmails(harness, "OK", "No")
+            Assert.Equal("Deleted 1 duplicate e-mail in 1 folder.", harness.Find(Of Label)("lblFolderName1").Text)
+            Assert.Equal(5, harness.Remaining("Inbox").Split(","c).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TimesMatchOnlyWithinTheAppliedSeconds()
+        Using harness As New PageHarness("RemoveWithinSeconds.xml", Bundle)
+            harness.ScanFolder(0, "Inbox")
+            SetAdvanced(harness, "1000", "30")
+            RemoveEmails(harness, "OK", "No")
+            Assert.Equal("Hello,Hello", harness.Remaining("Inbox"))
+            SetAdvanced(harness, "1000", "60")
+            RemoveEmails(harness, "OK", "No")
+            Assert.Equal("Hello", harness.Remaining("Inbox"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheTrialExpiresAfterOneHundredRemovals()
+        Using harness As New PageHarness("RemoveHundred.xml", Bundle)
+            harness.ScanFolder(0, "Inbox")
+            RemoveEmails(harness, "OK", "No")
+            Assert.Equal("Deleted 100 duplicate e-mails in 1 folder.", harness.Find(Of Label)("lblFolderName1").Text)
+            RemoveEmails(harness, "OK")
+            Assert.Equal(LimitMessage(), harness.Dialogs.Last())
+            Assert.Equal(2, harness.Remaining("Inbox").Split(","c).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDemoCountCarriesAcrossRuns()
+        PageHarness.ClearSettings()
+        SaveSetting("Eliminate Duplicates", "Eliminate Duplicates", "WindowPositionSetting", "100")
+        Using harness As New PageHarness("RemoveEmails.xml", Bundle, clear:=False)
+            harness.ScanFolder(0, "Inbox")
+            RemoveEmails(harness, "OK", "OK", "No")
+            Assert.Equal(LimitMessage(), harness.Dialogs(1))
+            Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
+        End Using
+    End Sub
+
+End Class
