@@ -435,7 +435,8 @@ Partial Public Class UC1
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderStoreId", m_moveToFolderList(7)(0).StoreId)
         End If
 
-        ' The cross-folder option columns 1 to 7 use the same keys as the posts section.
+        ' The cross-folder option columns 1 to 7 use the same keys as the posts section, and
+        ' column 8 the recipients key of the mail section.
         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSubject", m_options(7, 1))
         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeBody", m_options(7, 2))
         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeAttachmentsCount", m_options(7, 3))
@@ -443,6 +444,7 @@ Partial Public Class UC1
         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeImportance", m_options(7, 5))
         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSentTime", m_options(7, 6))
         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeReceivedTime", m_options(7, 7))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeRecipientsName", m_options(7, 8))
 
         ' This is cleared only after the last write succeeds. On any error the page stays dirty,
         ' and that is the only sign the caller gets that Apply failed.

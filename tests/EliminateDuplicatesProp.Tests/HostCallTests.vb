@@ -28,4 +28,76 @@ Public Class HostCallTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData(False, New String() {"DuplicateEliminatorBundle"}, "8", 8)>
+    <InlineData(True, New String() {}, "8", 8)>
+    <InlineData(True, New String() {"DuplicateEliminatorBundle"}, "0,1,2,3,4,5,6,7,8", 0)>
+    <InlineData(True, New String() {"DuplicateEmailEliminator", "DuplicateEliminatorTasks"}, "0,3,8", 3)>
+    Public Sub EnabledShowsTheTabsOfTheLicensedEditions(ByVal enable As Boolean, ByVal editions As String(), ByVal shown As String, ByVal selected As Integer)
+        Using harness As New PageHarness(editions:=editions)
+            CType(harness.Page, IModulePropAPI).Enabled = enable
+            Dim tabs = harness.Tabs
+            Assert.Equal(shown, String.Join(",", Enumerable.Range(0, 9).Where(Function(i) tabs.TabPages(i).TabVisible)))
+            Assert.Equal(selected, tabs.SelectedIndex)
+            Assert.Equal(enable, tabs.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HotHelpGoesToTheHostOncePerControlUntilReset()
+        Using harness As New PageHarness()
+            harness.Host.HotHelps.Clear()
+            harness.MouseOver("chkSubject")
+            harness.MouseOver("chkSubject")
+            Assert.Equal({PageHarness.LangString(15)}, harness.Host.HotHelps)
+            Assert.Equal("ok", CType(harness.Page, IModulePropAPI).SendPropMessage("ResetHelpText", ""))
+            harness.MouseOver("chkSubject")
+            Assert.Equal({PageHarness.LangString(15), PageHarness.LangString(15)}, harness.Host.HotHelps)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApplySavesEverySettingForTheNextPage()
+        Dim boxes As Dictionary(Of String, Boolean)
+        Using harness As New PageHarness("Folders.xml", {"DuplicateEliminatorBundle"})
+            boxes = AllBoxes(harness).ToDictionary(Function(b) b.Name, Function(b) Not b.Checked)
+            For Each box As CheckBox In AllBoxes(harness)
+                harness.Tick(box.Name, boxes(box.Name))
+            Next
+            harness.Find(Of RadioButton)("optMove4").Checked = True
+            harness.Find(Of TextBox)("txtMaxDuplicatesEx").Text = "250"
+            harness.Find(Of TextBox)("txtCompareWithinSeconds").Text = "30"
+            harness.Window.ValidateChildren()
+            CType(harness.Page, IModulePropAPI).Apply()
+            Assert.False(CType(harness.Page, IModulePropAPI).Dirty)
+        End Using
+        Using harness As New PageHarness("Folders.xml", {"DuplicateEliminatorBundle"}, clear:=False)
+            Assert.Empty(AllBoxes(harness).Where(Function(b) b.Checked <> boxes(b.Name)).Select(Function(b) b.Name))
+            Assert.Equal(61, boxes.Count)
+            Assert.True(harness.Find(Of RadioButton)("optMove4").Checked)
+            Assert.True(harness.Find(Of RadioButton)("optDelete5").Checked)
+            Assert.Equal("250", harness.Find(Of TextBox)("txtMaxDuplicatesEx").Text)
+            Assert.Equal("30", harness.Find(Of TextBox)("txtCompareWithinSeconds").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaximumDuplicatesRefusesTextAndTakesANumber()
+        Using harness As New PageHarness()
+            Dim box As TextBox = harness.Find(Of TextBox)("txtMaxDuplicatesEx")
+            box.Text = "abc"
+            harness.Answer("OK")
+            Assert.False(harness.Window.ValidateChildren())
+            Assert.Equal({"EliminateDuplicates: " & PageHarness.LangString(83)}, harness.Dialogs)
+            box.Text = "40"
+            Assert.True(harness.Window.ValidateChildren())
+            CType(harness.Page, IModulePropAPI).Apply()
+            Assert.Equal("40", GetSetting("Eliminate Duplicates", "EliminateDuplicates", "MaxDuplicates"))
+        End Using
+    End Sub
+
+    Private Shared Function AllBoxes(ByVal harness As PageHarness) As IEnumerable(Of CheckBox)
+        Return harness.Tabs.TabPages.SelectMany(Function(p) p.Controls.Cast(Of Control)()).SelectMany(Function(g) g.Controls.OfType(Of CheckBox)()).ToList()
+    End Function
+
 End Class

@@ -96,6 +96,12 @@ Public Class PageHarness
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Raises the control's MouseMove, as the mouse passing over it does.</summary>
+    Public Sub MouseOver(ByVal controlName As String)
+        Dim onMouseMove As MethodInfo = GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance)
+        onMouseMove.Invoke(Find(Of Control)(controlName), {New MouseEventArgs(MouseButtons.None, 0, 1, 1, 0)})
+    End Sub
+
     Public Sub Tick(ByVal checkBoxName As String, ByVal ticked As Boolean)
         Find(Of CheckBox)(checkBoxName).CheckState = If(ticked, CheckState.Checked, CheckState.Unchecked)
     End Sub
