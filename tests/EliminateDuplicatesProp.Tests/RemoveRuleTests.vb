@@ -65,6 +65,21 @@ Public Class RemoveRuleTests
     End Sub
 
     <Fact>
+    Public Sub AMoveToFolderThatIsGoneWarnsAndRemovesNothing()
+        PageHarness.ClearSettings()
+        SaveSetting("Eliminate Duplicates", "DuplicateEmailEliminator", "DuplicatesDelete", "False")
+        SaveSetting("Eliminate Duplicates", "DuplicateEmailEliminator", "MoveToFolderName", "Gone")
+        SaveSetting("Eliminate Duplicates", "DuplicateEmailEliminator", "MoveToFolderEntryId", "E-GONE")
+        SaveSetting("Eliminate Duplicates", "DuplicateEmailEliminator", "MoveToFolderStoreId", "S1")
+        Using harness As New PageHarness("RemoveEmails.xml", Bundle, clear:=False)
+            harness.ScanFolder(0, "Inbox")
+            RemoveEmails(harness, "OK", "OK")
+            Assert.Equal(PageHarness.LangString(95) & ": " & PageHarness.LangString(92) & "Gone" & PageHarness.LangString(93) & vbNewLine & PageHarness.LangString(94), harness.Dialogs(1))
+            Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MaximumDuplicatesStopsTheRun()
         Using harness As New PageHarness("RemoveEmails.xml", Bundle)
             harness.ScanFolder(0, "Inbox")
