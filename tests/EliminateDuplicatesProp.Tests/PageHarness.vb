@@ -111,6 +111,15 @@ Public Class PageHarness
         m_answers.Enqueue(Sub(dialog) Press(dialog, buttonText))
     End Sub
 
+    ''' <summary>Clicks Remove Now on the tab, answering the dialogs it shows in turn with these buttons.</summary>
+    Public Sub RemoveNow(ByVal tab As Integer, ByVal ParamArray answers As String())
+        For Each buttonText As String In answers
+            Answer(buttonText)
+        Next
+        Click("cmdDelete" & (tab + 1))
+        Xunit.Assert.Equal(0, UnusedAnswers)
+    End Sub
+
     ''' <summary>The next folder dialog gets these folders chosen (ticked), then OK.</summary>
     Public Sub ChooseFolders(ByVal ParamArray names As String())
         m_answers.Enqueue(Sub(dialog)

@@ -6,14 +6,6 @@ Public Class RemoveNowTests
 
     Private Shared ReadOnly Bundle As String() = {"DuplicateEliminatorBundle"}
 
-    ''' <summary>Clicks Remove Now on the tab, answering the trial note and the report question.</summary>
-    Private Shared Sub RemoveNow(ByVal harness As PageHarness, ByVal tab As Integer, Optional ByVal seeReport As String = "No")
-        harness.Answer("OK")
-        harness.Answer(seeReport)
-        harness.Click("cmdDelete" & (tab + 1))
-        Assert.Equal(0, harness.UnusedAnswers)
-    End Sub
-
     Private Shared Function Summary(ByVal harness As PageHarness, ByVal tab As Integer) As String
         Return harness.Find(Of Label)("lblFolderName" & (tab + 1)).Text
     End Function
@@ -22,7 +14,7 @@ Public Class RemoveNowTests
     Public Sub EmailDuplicatesAreDeletedReportedAndTheReportOpens()
         Using harness As New PageHarness("RemoveEmails.xml", Bundle)
             harness.ScanFolder(0, "Inbox")
-            RemoveNow(harness, 0, seeReport:="Yes")
+            harness.RemoveNow(0, "OK", "Yes")
             Assert.Equal("Deleted 2 duplicate e-mails in 1 folder.", Summary(harness, 0))
             Assert.Equal(2, harness.Dialogs.Count)
             Assert.Equal("Eliminate Duplicates: Deleted 2 duplicate e-mails in 1 folder." & vbNewLine & "Would you like to see a report showing the differences?", harness.Dialogs(1))
@@ -42,7 +34,7 @@ Public Class RemoveNowTests
             harness.ChooseFolders("Old Contacts")
             harness.Click("cmdMoveTo2")
             harness.ScanFolder(1, "Contacts")
-            RemoveNow(harness, 1)
+            harness.RemoveNow(1, "OK", "No")
             Assert.Equal("Moved 1 duplicate contact in 1 folder.", Summary(harness, 1))
             Assert.Equal("(555) 123-4567,555 123-4567", harness.Remaining("Contacts", "BusinessTelephoneNumber"))
             Assert.Equal("555 000-1111,555 000-2222", harness.Remaining("Contacts", "BusinessFaxNumber").Replace("(555) ", "555 "))
@@ -59,7 +51,7 @@ Public Class RemoveNowTests
     Public Sub EachItemTypeLosesOnlyItsDuplicate(ByVal tab As Integer, ByVal mailbox As String, ByVal folder As String, ByVal field As String, ByVal summaryText As String, ByVal left As String)
         Using harness As New PageHarness(mailbox, Bundle)
             harness.ScanFolder(tab, folder)
-            RemoveNow(harness, tab)
+            harness.RemoveNow(tab, "OK", "No")
             Assert.Equal(summaryText, Summary(harness, tab))
             Assert.Equal(left, harness.Remaining(folder, field))
         End Using
@@ -72,7 +64,7 @@ Public Class RemoveNowTests
             harness.ChooseFolders("Archive")
             harness.Click("cmdAcrossDuplicateFolders")
             CType(harness.Page, ElnetoInterfaceEngine.IModulePropAPI).Apply()
-            RemoveNow(harness, 7)
+            harness.RemoveNow(7, "OK", "No")
             Assert.Equal("Deleted 1 duplicate e-mail in 1 folder.", Summary(harness, 7))
             Assert.Equal("Total 10", harness.Remaining("Inbox", "Body"))
             Assert.Equal("Total 12", harness.Remaining("Archive", "Body"))

@@ -19,20 +19,12 @@ Public Class RemoveRuleTests
         CType(harness.Page, IModulePropAPI).Apply()
     End Sub
 
-    Private Shared Sub RemoveEmails(ByVal harness As PageHarness, ByVal ParamArray answers As String())
-        For Each answer As String In answers
-            harness.Answer(answer)
-        Next
-        harness.Click("cmdDelete1")
-        Assert.Equal(0, harness.UnusedAnswers)
-    End Sub
-
     <Fact>
     Public Sub UnappliedChangesStopTheRun()
         Using harness As New PageHarness("RemoveEmails.xml", Bundle)
             harness.ScanFolder(0, "Inbox")
             harness.Tick("chkBody", False)
-            RemoveEmails(harness, "OK", "OK")
+            harness.RemoveNow(0, "OK", "OK")
             Assert.Equal({TrialNote, "Eliminate Duplicates: You must click Apply in order to continue."}, harness.Dialogs)
             Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
         End Using
@@ -46,7 +38,7 @@ Public Class RemoveRuleTests
                 harness.Tick(box, False)
             Next
             CType(harness.Page, IModulePropAPI).Apply()
-            RemoveEmails(harness, "OK", "OK", "No")
+            harness.RemoveNow(0, "OK", "OK", "No")
             Assert.Equal(PageHarness.LangString(104) & ": " & PageHarness.LangString(107) & vbCrLf & PageHarness.LangString(108), harness.Dialogs(1))
             Assert.Equal(PageHarness.LangString(98), harness.Find(Of Label)("lblFolderName1").Text)
             Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
@@ -58,7 +50,7 @@ Public Class RemoveRuleTests
         Using harness As New PageHarness("RemoveEmails.xml", Bundle)
             harness.Find(Of RadioButton)("optMove1").Checked = True
             harness.ScanFolder(0, "Inbox")
-            RemoveEmails(harness, "OK", "OK")
+            harness.RemoveNow(0, "OK", "OK")
             Assert.Equal({TrialNote, PageHarness.LangString(91) & ": " & PageHarness.LangString(89) & vbNewLine & PageHarness.LangString(90)}, harness.Dialogs)
             Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
         End Using
@@ -73,7 +65,7 @@ Public Class RemoveRuleTests
         SaveSetting("Eliminate Duplicates", "DuplicateEmailEliminator", "MoveToFolderStoreId", "S1")
         Using harness As New PageHarness("RemoveEmails.xml", Bundle, clear:=False)
             harness.ScanFolder(0, "Inbox")
-            RemoveEmails(harness, "OK", "OK")
+            harness.RemoveNow(0, "OK", "OK")
             Assert.Equal(PageHarness.LangString(95) & ": " & PageHarness.LangString(92) & "Gone" & PageHarness.LangString(93) & vbNewLine & PageHarness.LangString(94), harness.Dialogs(1))
             Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
         End Using
@@ -84,7 +76,7 @@ Public Class RemoveRuleTests
         Using harness As New PageHarness("RemoveEmails.xml", Bundle)
             harness.ScanFolder(0, "Inbox")
             SetAdvanced(harness, "1", "0")
-            RemoveEmails(harness, "OK", "No")
+            harness.RemoveNow(0, "OK", "No")
             Assert.Equal("Deleted 1 duplicate e-mail in 1 folder.", harness.Find(Of Label)("lblFolderName1").Text)
             Assert.Equal(5, harness.Remaining("Inbox").Split(","c).Length)
         End Using
@@ -95,10 +87,10 @@ Public Class RemoveRuleTests
         Using harness As New PageHarness("RemoveWithinSeconds.xml", Bundle)
             harness.ScanFolder(0, "Inbox")
             SetAdvanced(harness, "1000", "30")
-            RemoveEmails(harness, "OK", "No")
+            harness.RemoveNow(0, "OK", "No")
             Assert.Equal("Hello,Hello", harness.Remaining("Inbox"))
             SetAdvanced(harness, "1000", "60")
-            RemoveEmails(harness, "OK", "No")
+            harness.RemoveNow(0, "OK", "No")
             Assert.Equal("Hello", harness.Remaining("Inbox"))
         End Using
     End Sub
@@ -107,9 +99,9 @@ Public Class RemoveRuleTests
     Public Sub TheTrialExpiresAfterOneHundredRemovals()
         Using harness As New PageHarness("RemoveHundred.xml", Bundle)
             harness.ScanFolder(0, "Inbox")
-            RemoveEmails(harness, "OK", "No")
+            harness.RemoveNow(0, "OK", "No")
             Assert.Equal("Deleted 100 duplicate e-mails in 1 folder.", harness.Find(Of Label)("lblFolderName1").Text)
-            RemoveEmails(harness, "OK")
+            harness.RemoveNow(0, "OK")
             Assert.Equal(LimitMessage(), harness.Dialogs.Last())
             Assert.Equal(2, harness.Remaining("Inbox").Split(","c).Length)
         End Using
@@ -121,7 +113,7 @@ Public Class RemoveRuleTests
         SaveSetting("Eliminate Duplicates", "Eliminate Duplicates", "WindowPositionSetting", "100")
         Using harness As New PageHarness("RemoveEmails.xml", Bundle, clear:=False)
             harness.ScanFolder(0, "Inbox")
-            RemoveEmails(harness, "OK", "OK", "No")
+            harness.RemoveNow(0, "OK", "OK", "No")
             Assert.Equal(LimitMessage(), harness.Dialogs(1))
             Assert.Equal(6, harness.Remaining("Inbox").Split(","c).Length)
         End Using
