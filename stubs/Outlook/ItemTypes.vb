@@ -1,28 +1,27 @@
 ' Stand-in item classes of Microsoft.Office.Interop.Outlook, named as Outlook names them, with the
 ' properties the duplicate comparers read. Class gives Outlook's object class numbers.
 
-Public Class MailItem
+''' <summary>What the sent item classes share: sender and times.</summary>
+Public MustInherit Class SentItemBase
     Inherits ItemBase
     Public Property SenderName As String = ""
-    Public Property [To] As String = ""
     Public Property SentOn As Date = NoDate
     Public Property ReceivedTime As Date = NoDate
+End Class
+
+Public Class MailItem
+    Inherits SentItemBase
+    Public Property [To] As String = ""
     Public Overrides ReadOnly Property [Class] As Integer = 43
 End Class
 
 Public Class PostItem
-    Inherits ItemBase
-    Public Property SenderName As String = ""
-    Public Property SentOn As Date = NoDate
-    Public Property ReceivedTime As Date = NoDate
+    Inherits SentItemBase
     Public Overrides ReadOnly Property [Class] As Integer = 45
 End Class
 
 Public Class MeetingItem
-    Inherits ItemBase
-    Public Property SenderName As String = ""
-    Public Property SentOn As Date = NoDate
-    Public Property ReceivedTime As Date = NoDate
+    Inherits SentItemBase
     Public Overrides ReadOnly Property [Class] As Integer = 53
 End Class
 
