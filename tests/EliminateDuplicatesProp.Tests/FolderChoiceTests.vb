@@ -3,6 +3,7 @@ Imports ElnetoInterfaceEngine
 Imports Xunit
 
 ''' <summary>Choosing the folders to scan and the move-to folder, through the pickers.</summary>
+<Xunit.Collection("Page")>
 Public Class FolderChoiceTests
 
     Private Shared ReadOnly Bundle As String() = {"DuplicateEliminatorBundle"}

@@ -2,6 +2,7 @@ Imports ElnetoInterfaceEngine
 Imports Xunit
 
 ''' <summary>The engine's calls on the page: load, SetHost and dirty marking.</summary>
+<Xunit.Collection("Page")>
 Public Class HostCallTests
 
     <Fact>

@@ -7,6 +7,24 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
+''' <summary>
+''' Mono's registry flushes each key the page writes from a timer three seconds later. Waiting for
+''' those timers after the last test keeps Mono's shutdown from aborting its timer thread while that
+''' thread sorts them, which would end the run with an unhandled exception.
+''' </summary>
+Public Class RegistryTimers
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.Sleep(4000)
+    End Sub
+End Class
+
+<Xunit.CollectionDefinition("Page")>
+Public Class PageCollection
+    Implements Xunit.ICollectionFixture(Of RegistryTimers)
+End Class
+
 ''' <summary>The host object the engine hands the page, recording what the page tells it.</summary>
 Public Class TestHost
     Public Property Engine As EngineStandIn

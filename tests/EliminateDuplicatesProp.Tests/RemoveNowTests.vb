@@ -2,6 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>Remove Now on each item tab: only the planted duplicates go.</summary>
+<Xunit.Collection("Page")>
 Public Class RemoveNowTests
 
     Private Shared ReadOnly Bundle As String() = {"DuplicateEliminatorBundle"}

@@ -2,6 +2,7 @@ Imports ElnetoInterfaceEngine
 Imports Xunit
 
 ''' <summary>The checks that stop or bound a Remove Now run, and the trial and demo limits.</summary>
+<Xunit.Collection("Page")>
 Public Class RemoveRuleTests
 
     Private Shared ReadOnly Bundle As String() = {"DuplicateEliminatorBundle"}
