@@ -32,14 +32,15 @@ Partial Public Class UC1
 
             If match Then : lastLine = 14
                 If m_options(2, 3) = "True" Then
-                    ' A failed start-time DateDiff is swallowed and the start times count as
-                    ' matching.
+                    ' A failed start-time DateDiff is cleared and the start times count as
+                    ' different.
                     On Error Resume Next ' if dates are too large OL throws an exception
                     Dim numSeconds As Integer = 0
                     numSeconds = Math.Abs(DateDiff(DateInterval.Second, item.Start, duplicatedItem.Start))
                     If Err.Number Then
                         ' Just eat the error
                         Err.Clear()
+                        match = False
                     Else
                         ' The tolerance is inclusive: with m_compareWithinSeconds = 60, a gap of
                         ' 60 seconds still matches and 61 does not.

@@ -37,7 +37,7 @@ Partial Public Class UC1
         Dim errStr As String
         Dim bodyDup As String
         Dim bodyItem As String
-        Dim iSecondsApart As Integer
+        Dim iSecondsApart As Long
         Dim compareStr As String
 
         ' This is a destructive module, setups are not supported - so can
@@ -228,7 +228,7 @@ ErrHandler:
                 errStr = "Error processing types " & CYSUtil.OutlookTypeName(duplicatedItem) & " and " _
                     & CYSUtil.OutlookTypeName(item) & ".  Reason: " & Err.Description _
                     & " LastLineNumber: " & lastLineNo & vbNewLine & "Subject: " & item.Subject & vbNewLine & _
-                    "Received: " & item.ReceivedTime
+                    "Due Date: " & item.DueDate
                 CYSUtil.YSUtil_MsgBox(errStr, MsgBoxStyle.OkOnly, Globals_Renamed.m_section & "." & PROC_NAME)
             Else
                 errStr = "Error processing types " & CYSUtil.OutlookTypeName(duplicatedItem) & " and " _
@@ -374,8 +374,7 @@ ErrHandler:
             If lastLineNo >= 11 Then
                 errStr = "Error processing types " & CYSUtil.OutlookTypeName(duplicatedItem) & " and " _
                     & CYSUtil.OutlookTypeName(item) & ".  Reason: " & Err.Description _
-                    & " LastLineNumber: " & lastLineNo & vbNewLine & "Subject: " & item.Subject & vbNewLine & _
-                    "Received: " & item.ReceivedTime
+                    & " LastLineNumber: " & lastLineNo & vbNewLine & "Subject: " & item.Subject
                 CYSUtil.YSUtil_MsgBox(errStr, MsgBoxStyle.OkOnly, Globals_Renamed.m_section & "." & PROC_NAME)
             Else
                 errStr = "Error processing types " & CYSUtil.OutlookTypeName(duplicatedItem) & " and " _

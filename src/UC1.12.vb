@@ -28,7 +28,7 @@ Partial Public Class UC1
         Dim body As String
         Dim duplicatedBody As String
         Dim valid As Boolean
-        Dim timeDiff As Integer
+        Dim timeDiff As Long
         Dim optionsRow As Integer
     If acrossOptionsWanted Then
       ' Row 7 holds the settings for the across comparison and row 6 the normal ones. Columns 1 to

@@ -167,6 +167,7 @@ Partial Public Class UC1
                             errorLocal = 12
                             olEmail = items.Item(loopBack)
                             errorLocal = 16
+                            currentItemIndex = 0
 
                             ' The comparer is chosen by the class of the olFolder item, not by the
                             ' folder's default type.

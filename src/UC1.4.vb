@@ -928,7 +928,9 @@ ErrHandler:
 
         CYSUtil.YSUtil_MsgBox("Error occurred at line " & nextStep & ".  Reason: " &
             Err.Description, , "EliminateDuplicates.UserControl_Show")
-        ' The error is reported and cleared, and the page is left as far as loading got.
+        ' The error is reported and cleared, and the page is left as far as loading got. Changes
+        ' made from now on still mark the page modified.
+        m_initializing = False
         Err.Clear()
 
     End Sub

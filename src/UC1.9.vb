@@ -394,6 +394,7 @@ Partial Public Class UC1
                                         Cursor.Current = System.Windows.Forms.Cursors.Default
                                         Dim frmYN As New frmYesNo
                                         dlgResult = frmYN.ShowDialog()
+                                        frmYN.Dispose()
                                         frmYN = Nothing
 
                                         If dlgResult = MsgBoxResult.No Then
@@ -447,9 +448,9 @@ CleanupAndExit:
             WriteToLog("PrepareItems", "Eliminated Count: " & deleteCount & " items have been eliminated")
             Cursor.Current = System.Windows.Forms.Cursors.Default
             Exit Function
-' On error the function keeps the 0 set earlier, even if items were already removed in this run.
-' It also does not pass through CleanupAndExit. The message names the pair being compared and the
-' last checkpoint value.
+' On error the function returns the items removed so far and resets the progress bar. It does not
+' pass through CleanupAndExit. The message names the pair being compared and the last checkpoint
+' value.
 ErrHand:
             Cursor.Current = System.Windows.Forms.Cursors.Default
 
@@ -466,6 +467,8 @@ ErrHand:
 
             End If
             Err.Clear()
+            If Not prog Is Nothing Then prog.Value = prog.Minimum
+            EliminateDuplicates = deleteCount
 
         End Function
 

@@ -384,9 +384,11 @@ Partial Public Class UC1
         Exit Sub
 
 local_err:
-        ' The message shows the last lineNumber reached and Err.Description. Err.Clear then resets
-        ' the error state before the method returns.
+        ' The message shows the last lineNumber reached and Err.Description. The run button is
+        ' re-enabled, and Err.Clear then resets the error state before the method returns.
         CYSUtil.YSUtil_MsgBox("Error occurred at line " & lineNumber & ".  Reason: " & Err.Description, CType(0, MsgBoxResult), m_section & ".DeleteDuplicates")
+        deleteBtn.Text = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 97)
+        deleteBtn.Enabled = True
 
         Err.Clear()
 

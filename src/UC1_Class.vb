@@ -23,7 +23,7 @@ Partial Public Class UC1
         Dim lastLineNumber As Integer
         Dim timestampMessage, item1Body, item2Body As String
         Dim hasValidClass As Boolean
-        Dim secondsDiff, optionsToCheck As Integer
+        Dim secondsDiff As Long, optionsToCheck As Integer
         Dim item1ReceivedTime, item2ReceivedTime As Date
 
         ' Row 7 of m_options holds the settings for comparing across folders and row 0 the normal

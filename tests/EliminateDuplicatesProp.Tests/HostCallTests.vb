@@ -1,3 +1,4 @@
+Imports System.IO
 Imports ElnetoInterfaceEngine
 Imports Xunit
 
@@ -27,6 +28,18 @@ Public Class HostCallTests
             Assert.True(CType(harness.Page, IModulePropAPI).Dirty)
             Assert.Equal(1, harness.Host.StatusChanges)
         End Using
+        ' A load that fails part way still leaves the user's changes counted.
+        Dim lang As String = Path.Combine(Path.GetDirectoryName(GetType(ElnetoShared.CYSUtil).Assembly.Location), "EliminateDuplicates.lang")
+        File.Move(lang, lang & ".away")
+        Try
+            Using harness As New PageHarness()
+                Assert.StartsWith("EliminateDuplicates.UserControl_Show: Error occurred at line 10.", harness.Dialogs(0))
+                harness.Tick("chkBody", Not harness.Find(Of CheckBox)("chkBody").Checked)
+                Assert.Equal(1, harness.Host.StatusChanges)
+            End Using
+        Finally
+            File.Move(lang & ".away", lang)
+        End Try
     End Sub
 
     <Theory>

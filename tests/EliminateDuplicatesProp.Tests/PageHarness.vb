@@ -195,9 +195,10 @@ Public Class PageHarness
         m_timer.Start()
     End Sub
 
+    ''' <summary>A dialog without that button is closed, so an unexpected dialog fails the test and does not hang it.</summary>
     Private Shared Sub Press(ByVal dialog As Form, ByVal buttonText As String)
-        Dim buttons As IEnumerable(Of Button) = AllControls(dialog).OfType(Of Button)()
-        buttons.First(Function(b) b.Text.Replace("&", "") = buttonText).PerformClick()
+        Dim button As Button = AllControls(dialog).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = buttonText)
+        If button Is Nothing Then dialog.Close() Else button.PerformClick()
     End Sub
 
     Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
@@ -212,10 +213,10 @@ Public Class PageHarness
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        m_timer.Stop()
-        m_timer.Dispose()
         Window.Close()
         Window.Dispose()
+        m_timer.Stop()
+        m_timer.Dispose()
         If MailboxPath IsNot Nothing Then File.Delete(MailboxPath)
     End Sub
 End Class

@@ -58,6 +58,25 @@ Public Class RemoveNowTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData(3, "RemoveTasks.xml", "Tasks", "DuplicateEliminatorTasks.TaskEliminateDuplicate")>
+    <InlineData(4, "RemoveNotes.xml", "Notes", "DuplicateEliminatorNotes.NoteEliminateDuplicate")>
+    Public Sub ADeleteTheMailboxRefusesIsReportedByTheComparer(ByVal tab As Integer, ByVal mailbox As String, ByVal folder As String, ByVal caption As String)
+        Using harness As New PageHarness(mailbox, Bundle)
+            harness.ScanFolder(tab, folder)
+            File.Delete(harness.MailboxPath)
+            Directory.CreateDirectory(harness.MailboxPath)
+            Try
+                harness.RemoveNow(tab, "OK")
+            Finally
+                Directory.Delete(harness.MailboxPath)
+            End Try
+            Assert.Contains(harness.Dialogs, Function(d) d.StartsWith(caption & ": Error processing types") AndAlso d.Contains("LastLineNumber: 28"))
+            Dim report As String = File.ReadAllText(ElnetoShared.CYSUtil.YSUtil_GetAppDataFolder() & "Eliminate Duplicates Report.txt")
+            Assert.Contains("Data error occurred.", report)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AcrossFoldersRemovesCopiesOfTheOriginalsFromTheOtherFolder()
         Using harness As New PageHarness("RemoveAcross.xml", Bundle)

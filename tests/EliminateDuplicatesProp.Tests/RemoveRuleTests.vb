@@ -89,10 +89,11 @@ Public Class RemoveRuleTests
             harness.ScanFolder(0, "Inbox")
             SetAdvanced(harness, "1000", "30")
             harness.RemoveNow(0, "OK", "No")
-            Assert.Equal("Hello,Hello", harness.Remaining("Inbox"))
+            Assert.Equal("Hello,Hello,Hello", harness.Remaining("Inbox"))
             SetAdvanced(harness, "1000", "60")
             harness.RemoveNow(0, "OK", "No")
-            Assert.Equal("Hello", harness.Remaining("Inbox"))
+            Assert.Equal("Hello,Hello", harness.Remaining("Inbox"))
+            Assert.Equal(4, harness.Dialogs.Count)
         End Using
     End Sub
 
