@@ -12,7 +12,7 @@ Partial Public Class UC1
     ''' </summary>
     Private Function EliminateDuplicatesAcrossFolders(ByRef olFolder As Microsoft.Office.Interop.Outlook.MAPIFolder, ByRef olCompareAgainstFolder As Microsoft.Office.Interop.Outlook.MAPIFolder, Optional ByRef moveToFolder As Microsoft.Office.Interop.Outlook.MAPIFolder = Nothing) As Integer
         'Eliminates duplicates between two email based folders
-        On Error GoTo Error_Renamed
+        On Error GoTo ErrorHandler
 
         Dim errorLocal As Integer
         errorLocal = 2
@@ -120,7 +120,7 @@ Partial Public Class UC1
 
             'In case the sheet is empty, avoid an error
             On Error Resume Next
-            ' From here on, item errors do not reach Error_Renamed: each failing statement is
+            ' From here on, item errors do not reach ErrorHandler: each failing statement is
             ' skipped and the loop carries on, so a bad item never stops the run.
             errorLocal = 8
             If items.Count >= 1 Then
@@ -259,7 +259,7 @@ Finish:
         ' for the closing steps.
         Err.Clear()
 
-        On Error GoTo Error_Renamed
+        On Error GoTo ErrorHandler
 
         errorLocal = 28
         ProgressBar8.Value = ProgressBar8.Minimum
@@ -269,7 +269,7 @@ Finish:
 
         Exit Function
 
-Error_Renamed:
+ErrorHandler:
 
         Cursor.Current = Cursors.Default
 

@@ -87,7 +87,6 @@ Partial Public Class UC1
     ''' ***********************************************************
     Private Sub DeleteDuplicates(ByRef indexType As Short)
         On Error GoTo local_err
-        Dim vsIndex As Integer
         Dim newFolder As Outlook.MAPIFolder
         Dim moveToFolder As Outlook.MAPIFolder
         Dim moveToFolderEntryId As String
@@ -100,7 +99,7 @@ Partial Public Class UC1
         Dim vsIndexTab As Integer = vsIndexTab1.SelectedIndex  'determine which tab is active
         Dim canceled As Boolean
         Dim lineNumber As Integer
-        Dim CFolder As CFolder
+        Dim folder As CFolder
         Dim outlookFolder As Outlook.MAPIFolder
         Dim eapi As ElnetoInterfaceEngine.IEngineAPI
         Dim cFoldr As CFolder
@@ -224,8 +223,8 @@ Partial Public Class UC1
             'Remove duplicates in the top folder list(first loop) which match the bottom folder list(second loop)
             For Each kvPair In duplicateFolderList
                 lineNumber = 10
-                CFolder = kvPair.Value
-                outlookFolder = eapi.YSGetFolder(CFolder.EntryId, CFolder.StoreId)
+                folder = kvPair.Value
+                outlookFolder = eapi.YSGetFolder(folder.EntryId, folder.StoreId)
                 If Not outlookFolder Is Nothing Then
                     For Each kvPair2 In m_duplicatesAcrossFolderList
                         lineNumber = 12
@@ -236,12 +235,12 @@ Partial Public Class UC1
                             weSearchedAcrossFolders = False
                             'This is an optimization for the time-consuming  across folders clean.
                             'Folder names, StoreIds, and EntryIds are the same, then by pass over across folders
-                            If CFolder.Name = cFoldr.Name Then
-                                If CFolder.EntryId = cFoldr.EntryId Then
-                                    If CFolder.StoreId = cFoldr.StoreId Then
+                            If folder.Name = cFoldr.Name Then
+                                If folder.EntryId = cFoldr.EntryId Then
+                                    If folder.StoreId = cFoldr.StoreId Then
                                         lineNumber = 16
                                         weSearchedAcrossFolders = True
-                                        WriteToLog("DeleteDuplicates", "Same folder name: " & CFolder.Name)
+                                        WriteToLog("DeleteDuplicates", "Same folder name: " & folder.Name)
                                         'Examine the default item type of the folder, whether it be an email folder, contact folder, etc...
                                         If outlookFolder.DefaultItemType = Outlook.OlItemType.olPostItem Then
                                             ' The folder's default item type is checked here, and
@@ -272,7 +271,7 @@ Partial Public Class UC1
 
                 End If
                 outlookFolder = Nothing
-                CFolder = Nothing
+                folder = Nothing
                 If canceled Then
                     Exit For
                 End If
@@ -282,8 +281,8 @@ Partial Public Class UC1
             'Loop through each folder that was selected on each chekcbox in the vsIndex Tab.
             For Each kvPair In duplicateFolderList
                 lineNumber = 32
-                CFolder = kvPair.Value
-                outlookFolder = eapi.YSGetFolder(CFolder.EntryId, CFolder.StoreId)
+                folder = kvPair.Value
+                outlookFolder = eapi.YSGetFolder(folder.EntryId, folder.StoreId)
                 If Not outlookFolder Is Nothing Then
                     lineNumber = 34
                     duplicatesEliminated = EliminateDuplicates(indexType, outlookFolder, moveToFolder)
@@ -295,7 +294,7 @@ Partial Public Class UC1
                     totalDuplicatesEliminated = totalDuplicatesEliminated + duplicatesEliminated
                 End If
                 outlookFolder = Nothing
-                CFolder = Nothing
+                folder = Nothing
             Next kvPair
         End If
 

@@ -131,7 +131,7 @@ Partial Public Class UC1
         Dim intLastLineNumber As Integer = 2
             Dim intI As Integer
             Dim objPost As Object
-            Dim objPrev_Renamed As Object
+            Dim objPrev As Object
             Dim objPostAttach As Object
             Dim intCount As Integer
             Dim intX As Integer
@@ -310,7 +310,7 @@ Partial Public Class UC1
                             objPost = items.Item(intI - 1)
 
                             intLastLineNumber = 14
-                            objPrev_Renamed = items.Item(intI)
+                            objPrev = items.Item(intI)
                             intLastLineNumber = 15
                             objPostAttach = Nothing
                             If Not objPost Is Nothing Then
@@ -323,29 +323,29 @@ Partial Public Class UC1
 
                             If indexType = 0 Or indexType = 7 Then 'email
                                 If indexType = 7 Then
-                                    imyResult = EmailEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder, True)
+                                    imyResult = EmailEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder, True)
                                 Else
-                                    imyResult = EmailEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder, False)
+                                    imyResult = EmailEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder, False)
                                 End If
                             ElseIf indexType = 1 Then 'contact
-                                imyResult = ContactEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder)
+                                imyResult = ContactEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                                 If imyResult = 0 Then
                                     If Not objPostAttach Is Nothing Then
                                         imyResult = ContactEliminateDuplicate(objPost, objPostAttach, bIsInDemo, moveToFolder)
                                     End If
                                 End If
                             ElseIf indexType = 2 Then 'appt
-                                imyResult = AppointmentEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder)
+                                imyResult = AppointmentEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                             ElseIf indexType = 3 Then 'task
-                                imyResult = TaskEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder)
+                                imyResult = TaskEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                             ElseIf indexType = 6 Then 'POST 
-                                imyResult = PostEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder, False)
+                                imyResult = PostEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder, False)
                             ElseIf indexType = 5 Then 'JOURNAL 
-                                imyResult = JournalEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder)
+                                imyResult = JournalEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                             ElseIf indexType = 4 Then 'note
-                                imyResult = NoteEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder)
+                                imyResult = NoteEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                             ElseIf indexType = 7 Then 'across
-                                imyResult = AcrossEliminateDuplicate(objPost, objPrev_Renamed, bIsInDemo, moveToFolder)
+                                imyResult = AcrossEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                             End If
                             ' Report items are only written to the report. The comparison above
                             ' has already been attempted for them.
@@ -415,10 +415,10 @@ Partial Public Class UC1
                             ' Release the COM references for this pair on every pass, so a large
                             ' folder does not keep hundreds of Outlook items alive.
                             YSUtil_DestroyComObject(objPostAttach)
-                            YSUtil_DestroyComObject(objPrev_Renamed)
+                            YSUtil_DestroyComObject(objPrev)
                             YSUtil_DestroyComObject(objPost)
                             objPostAttach = Nothing
-                            objPrev_Renamed = Nothing
+                            objPrev = Nothing
                             objPost = Nothing
                         Next
                     End With
@@ -431,7 +431,7 @@ CleanupAndExit:
             objPost = Nothing
 
             objPost = Nothing
-            objPrev_Renamed = Nothing
+            objPrev = Nothing
 
             ' Clear any pending error and re-arm the handler before the final steps.
             Err.Clear()
@@ -454,16 +454,16 @@ CleanupAndExit:
 ErrHand:
             Cursor.Current = System.Windows.Forms.Cursors.Default
 
-            If Not objPrev_Renamed Is Nothing Then
+            If Not objPrev Is Nothing Then
 
-                YSUtil_MsgBox("Error processing types " & OutlookTypeName(objPrev_Renamed) & " and " & OutlookTypeName(objPost) & " at line " & intLastLineNumber & ".  Reason: " & Err.Description & Chr(13) & Chr(10) & "Subject: " & objPrev_Renamed.Subject, MsgBoxStyle.OkOnly, m_section & "." & "EliminateDuplicates")
+                YSUtil_MsgBox("Error processing types " & OutlookTypeName(objPrev) & " and " & OutlookTypeName(objPost) & " at line " & intLastLineNumber & ".  Reason: " & Err.Description & Chr(13) & Chr(10) & "Subject: " & objPrev.Subject, MsgBoxStyle.OkOnly, m_section & "." & "EliminateDuplicates")
 
 
             ElseIf Not objPost Is Nothing Then
-                YSUtil_MsgBox("Error processing types " & OutlookTypeName(objPrev_Renamed) & " and " & OutlookTypeName(objPost) & ".  Reason: " & Err.Description & " LastLineNumber: " & intLastLineNumber & Chr(13) & Chr(10) & "Subject: " & objPost.Subject, MsgBoxStyle.OkOnly, m_section & "." & "EliminateDuplicates")
+                YSUtil_MsgBox("Error processing types " & OutlookTypeName(objPrev) & " and " & OutlookTypeName(objPost) & ".  Reason: " & Err.Description & " LastLineNumber: " & intLastLineNumber & Chr(13) & Chr(10) & "Subject: " & objPost.Subject, MsgBoxStyle.OkOnly, m_section & "." & "EliminateDuplicates")
 
             Else
-                YSUtil_MsgBox("Error processing types " & OutlookTypeName(objPrev_Renamed) & " and " & OutlookTypeName(objPost) & ".  Reason: " & Err.Description & " LastLineNumber: " & intLastLineNumber, MsgBoxStyle.OkOnly, m_section & "." & "EliminateDuplicates")
+                YSUtil_MsgBox("Error processing types " & OutlookTypeName(objPrev) & " and " & OutlookTypeName(objPost) & ".  Reason: " & Err.Description & " LastLineNumber: " & intLastLineNumber, MsgBoxStyle.OkOnly, m_section & "." & "EliminateDuplicates")
 
             End If
             Err.Clear()

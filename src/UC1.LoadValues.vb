@@ -1,9 +1,7 @@
 Imports Microsoft.Office.Interop
 Imports System.Data.OleDb
 Imports System.Collections.ObjectModel
-Imports ElnetoAPI
 Imports ElnetoShared
-Imports ElnetoCustomType
 Imports ElnetoRegistration
 Imports ElnetoInterfaceEngine
 Imports C1.Win.C1SuperTooltip
@@ -25,8 +23,6 @@ Partial Public Class UC1
         ' failing line keep whatever the controls and fields held before. A non-numeric count, an
         ' unconvertible delete flag or a repeated folder key is enough to stop it.
         On Error GoTo ErrorHandler
-
-        Dim lReturn As Int32 = 2
 
         'Duplicates Email
         m_maxDuplicates = GetSetting(CYSUtil.YSUtil_GetAppTitle, "EliminateDuplicates", "MaxDuplicates", 1000)

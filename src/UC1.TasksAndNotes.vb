@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports C1.Win.C1Input
 Imports Outlook = Microsoft.Office.Interop.Outlook
-Imports SharedProject
 Imports ElnetoShared
 
 Partial Public Class UC1
@@ -30,7 +29,7 @@ Partial Public Class UC1
 
         Const PROC_NAME As String = "TaskEliminateDuplicate"
         Dim sKey As String
-        Dim continue_Renamed As Boolean
+        Dim match As Boolean
         ' Progress marker shown in the error message. The handler adds the subject only when this
         ' is 11 or more, so failures before the first field test report types only.
         Dim lastLineNo As Integer
@@ -56,16 +55,16 @@ Partial Public Class UC1
 
             ' Each test below runs only while this is True. The first mismatch stops further reads
             ' and is the only difference logged.
-            continue_Renamed = True
+            match = True
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 12
                 ' Subject and due date need an exact match; only the start date gets a tolerance.
                 If m_options(3, 1) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Subject <> duplicatedItem.Subject Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "Subjects are different"
                         WriteToLog(sKey, compareStr)
@@ -74,13 +73,13 @@ Partial Public Class UC1
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 14
                 If m_options(3, 2) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.DueDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.DueDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.DueDate <> duplicatedItem.DueDate Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "DueDates are different: " & item.DueDate & "; " & duplicatedItem.DueDate
                         WriteToLog(sKey, compareStr)
@@ -88,7 +87,7 @@ Partial Public Class UC1
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 16
                 If m_options(3, 3) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.StartDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -99,7 +98,7 @@ Partial Public Class UC1
                     ' Example: starts of 10:00:00 and 10:00:45 give 45, which matches with a
                     ' tolerance of 60. The order of the two items does not matter because of Abs.
                     If iSecondsApart > m_compareWithinSeconds Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "StartDates are different: " & item.StartDate & "; " & duplicatedItem.StartDate
                         WriteToLog(sKey, compareStr)
@@ -108,13 +107,13 @@ Partial Public Class UC1
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 18
                 If m_options(3, 4) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Status. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Status. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Status <> duplicatedItem.Status Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "Statuses are different"
                         WriteToLog(sKey, compareStr)
@@ -123,13 +122,13 @@ Partial Public Class UC1
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 20
                 If m_options(3, 5) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Importance. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Importance. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Importance <> duplicatedItem.Importance Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "Importance are different"
                         WriteToLog(sKey, compareStr)
@@ -138,13 +137,13 @@ Partial Public Class UC1
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 22
                 If m_options(3, 6) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.PercentComplete. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.PercentComplete. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.PercentComplete <> duplicatedItem.PercentComplete Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "PercentCompletes are different"
                         WriteToLog(sKey, compareStr)
@@ -153,13 +152,13 @@ Partial Public Class UC1
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 24
                 If m_options(3, 7) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Owner. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Owner. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Owner <> duplicatedItem.Owner Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "Owners are different"
                         WriteToLog(sKey, compareStr)
@@ -169,7 +168,7 @@ Partial Public Class UC1
             End If
 
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 26
                 If m_options(3, 8) = "True" Then
                     ' The 182 to 189 markers show which body step failed: reading item, stripping
@@ -188,7 +187,7 @@ Partial Public Class UC1
                     bodyDup = Strip(bodyDup)
                     lastLineNo = 189
                     If bodyItem <> bodyDup Then  ' Cannot compare styled strings
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareTasks"
                         compareStr = "Bodies are different"
                         WriteToLog(sKey, compareStr)
@@ -200,7 +199,7 @@ Partial Public Class UC1
             lastLineNo = 28
 
             ' Still True here means every enabled test matched, or none was enabled.
-            If continue_Renamed Then
+            If match Then
                 DeleteItem(duplicatedItem, moveToFolder)
                 'UPGRADE_NOTE: Object duplicatedItem may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
                 duplicatedItem = Nothing
@@ -264,7 +263,7 @@ ErrHandler:
 
         Const PROC_NAME As String = "NoteEliminateDuplicate"
         Dim sKey As String
-        Dim continue_Renamed As Boolean
+        Dim match As Boolean
         Dim lastLineNo As Integer
         Dim errStr As String
         Dim bodyDup As String
@@ -286,15 +285,15 @@ ErrHandler:
 
             ' The tests short-circuit. After the first mismatch the later fields are not read, and
             ' only that one difference is logged.
-            continue_Renamed = True
+            match = True
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 12
                 If m_options(4, 1) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Subject <> duplicatedItem.Subject Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareNotes"
                         compareStr = "Subjects are different"
                         WriteToLog(sKey, compareStr)
@@ -303,7 +302,7 @@ ErrHandler:
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 ' This reuses marker 12, so an error in the color test reports the same marker as
                 ' the subject test.
                 lastLineNo = 12
@@ -311,7 +310,7 @@ ErrHandler:
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Color. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Color. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Color <> duplicatedItem.Color Then
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareNotes"
                         compareStr = "Colors are different"
                         WriteToLog(sKey, compareStr)
@@ -320,7 +319,7 @@ ErrHandler:
                 End If
             End If
 
-            If continue_Renamed Then
+            If match Then
                 lastLineNo = 26
                 If m_options(4, 3) = "True" Then
                     ' Body sub-steps use the same 182 to 189 markers as in the task comparison.
@@ -337,7 +336,7 @@ ErrHandler:
                     bodyDup = Strip(bodyDup)
                     lastLineNo = 189
                     If bodyItem <> bodyDup Then  ' Cannot compare styled strings
-                        continue_Renamed = False
+                        match = False
                         sKey = "CompareNotes"
                         compareStr = "Bodies are different"
                         WriteToLog(sKey, compareStr)
@@ -349,7 +348,7 @@ ErrHandler:
             lastLineNo = 28
 
             ' Only the duplicate is removed; the first item is always kept.
-            If continue_Renamed Then
+            If match Then
                 DeleteItem(duplicatedItem, moveToFolder)
                 'UPGRADE_NOTE: Object duplicatedItem may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
                 duplicatedItem = Nothing
