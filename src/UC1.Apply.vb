@@ -45,14 +45,14 @@ Partial Public Class UC1
         ' FolderEntryId0..2 and FolderStoreId0..2.
         Dim index As Integer = 0
         ' Mail
-        If m_duplicatesFolderList(0) IsNot Nothing Then
+        If m_duplicatesFolderList(m_emailIndex) IsNot Nothing Then
             ' The count is written alongside the numbered entries, and a reader must stop at
             ' FolderCount. Numbered keys left from a longer earlier list are not removed. For
             ' example, going from 5 folders to 2 leaves FolderName2..4 in place.
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "FolderCount", m_duplicatesFolderList(0).Count)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "FolderCount", m_duplicatesFolderList(m_emailIndex).Count)
             ' The loop drives the enumerator by hand. Each Current is a pair whose Value holds the
             ' folder's name, entry id and store id.
-            With m_duplicatesFolderList(0).GetEnumerator
+            With m_duplicatesFolderList(m_emailIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "FolderName" & index, .Value.Name)
@@ -84,31 +84,31 @@ Partial Public Class UC1
         ' Only the first entry of the move-to list is saved. If the list is Nothing, the MoveTo
         ' keys keep whatever was stored before. A list that is not Nothing must hold at least one
         ' entry, or the (0) index fails and sends control to ErrHandler.
-        If m_moveToFolderList(0) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderName", m_moveToFolderList(0)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderEntryId", m_moveToFolderList(0)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderStoreId", m_moveToFolderList(0)(0).StoreId)
+        If m_moveToFolderList(m_emailIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderName", m_moveToFolderList(m_emailIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderEntryId", m_moveToFolderList(m_emailIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderStoreId", m_moveToFolderList(m_emailIndex)(0).StoreId)
         End If
 
         ' Row 0 of m_options is mail, and each option column starts at 1. The column-to-key
         ' mapping here must match wherever m_options is filled.
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSubject", m_options(0, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeBody", m_options(0, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeAttachmentsCount", m_options(0, 3))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSenderName", m_options(0, 4))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeImportance", m_options(0, 5))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSentTime", m_options(0, 6))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeReceivedTime", m_options(0, 7))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeRecipientsName", m_options(0, 8))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSubject", m_options(m_emailIndex, m_emailOption_subject))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeBody", m_options(m_emailIndex, m_emailOption_body))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeAttachmentsCount", m_options(m_emailIndex, m_emailOption_attachments))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSenderName", m_options(m_emailIndex, m_emailOption_senderName))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeImportance", m_options(m_emailIndex, m_emailOption_importance))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSentTime", m_options(m_emailIndex, m_emailOption_sentTime))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeReceivedTime", m_options(m_emailIndex, m_emailOption_receivedTime))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeRecipientsName", m_options(m_emailIndex, m_emailOption_recipientsName))
 
         ' The index restarts at 0 so that each section's numbered keys begin at FolderName0.
         index = 0
         ' Contacts
-        If m_duplicatesFolderList(1) IsNot Nothing Then
+        If m_duplicatesFolderList(m_contactsIndex) IsNot Nothing Then
             ' Contacts use row 1 of m_duplicatesFolderList and m_moveToFolderList, with the same
             ' count-then-entries layout as mail.
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "FolderCount", m_duplicatesFolderList(1).Count)
-            With m_duplicatesFolderList(1).GetEnumerator
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "FolderCount", m_duplicatesFolderList(m_contactsIndex).Count)
+            With m_duplicatesFolderList(m_contactsIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "FolderName" & index, .Value.Name)
@@ -133,36 +133,36 @@ Partial Public Class UC1
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "DuplicatesMove", "True")
         End If
 
-        If m_moveToFolderList(1) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderName", m_moveToFolderList(1)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderEntryId", m_moveToFolderList(1)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderStoreId", m_moveToFolderList(1)(0).StoreId)
+        If m_moveToFolderList(m_contactsIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderName", m_moveToFolderList(m_contactsIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderEntryId", m_moveToFolderList(m_contactsIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderStoreId", m_moveToFolderList(m_contactsIndex)(0).StoreId)
         End If
 
         ' Column 11 is last name and column 12 is FileAs, so the columns do not follow the key
         ' order. Keep this mapping identical where m_options(1, n) is set.
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeFirstName", m_options(1, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeLastName", m_options(1, 11))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeCompanyName", m_options(1, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessAddress", m_options(1, 3))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeHomeAddress", m_options(1, 4))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessTelephone", m_options(1, 5))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessFax", m_options(1, 6))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeNotesArea", m_options(1, 7))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeEmailAddress", m_options(1, 8))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeHomePhone", m_options(1, 9))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeMobilePhone", m_options(1, 10))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeFileAs", m_options(1, 12))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeFirstName", m_options(m_contactsIndex, m_contactOption_firstName))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeLastName", m_options(m_contactsIndex, m_contactOption_lastName))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeCompanyName", m_options(m_contactsIndex, m_contactOption_companyName))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessAddress", m_options(m_contactsIndex, m_contactOption_businessAddr))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeHomeAddress", m_options(m_contactsIndex, m_contactOption_homeAddr))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessTelephone", m_options(m_contactsIndex, m_contactOption_businessPhone))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessFax", m_options(m_contactsIndex, m_contactOption_businessFax))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeNotesArea", m_options(m_contactsIndex, m_contactOption_notesArea))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeEmailAddress", m_options(m_contactsIndex, m_contactOption_email))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeHomePhone", m_options(m_contactsIndex, m_contactOption_homePhone))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeMobilePhone", m_options(m_contactsIndex, m_contactOption_mobilePhone))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeFileAs", m_options(m_contactsIndex, m_contactOption_fileAs))
 
         ' Calendar uses row 2 throughout.
         index = 0
         ' Appointments/Calendar
-        If m_duplicatesFolderList(2) IsNot Nothing Then
+        If m_duplicatesFolderList(m_appointmentsIndex) IsNot Nothing Then
             ' The first three sections are named "Duplicate<Type>Eliminator", and the later ones
             ' "DuplicateEliminator<Type>". Readers must use these exact section names. Renaming
             ' any of them leaves the stored settings under the old name.
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "FolderCount", m_duplicatesFolderList(2).Count)
-            With m_duplicatesFolderList(2).GetEnumerator
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "FolderCount", m_duplicatesFolderList(m_appointmentsIndex).Count)
+            With m_duplicatesFolderList(m_appointmentsIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "FolderName" & index, .Value.Name)
@@ -185,30 +185,30 @@ Partial Public Class UC1
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "DuplicatesMove", "True")
         End If
 
-        If m_moveToFolderList(2) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderName", m_moveToFolderList(2)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderEntryId", m_moveToFolderList(2)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderStoreId", m_moveToFolderList(2)(0).StoreId)
+        If m_moveToFolderList(m_appointmentsIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderName", m_moveToFolderList(m_appointmentsIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderEntryId", m_moveToFolderList(m_appointmentsIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderStoreId", m_moveToFolderList(m_appointmentsIndex)(0).StoreId)
         End If
 
 
         ' Appointment start and end are columns 3 and 4. Journals store them in columns 5 and 6
         ' instead.
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeSubject", m_options(2, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeLocation", m_options(2, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeStart", m_options(2, 3))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeEnd", m_options(2, 4))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeBody", m_options(2, 5))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeCategories", m_options(2, 6))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeRecurrenceState", m_options(2, 7))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeRequiredAttendees", m_options(2, 8))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeSubject", m_options(m_appointmentsIndex, m_apptOption_subject))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeLocation", m_options(m_appointmentsIndex, m_apptOption_location))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeStart", m_options(m_appointmentsIndex, m_apptOption_start))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeEnd", m_options(m_appointmentsIndex, m_apptOption_end))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeBody", m_options(m_appointmentsIndex, m_apptOption_body))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeCategories", m_options(m_appointmentsIndex, m_apptOption_categories))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeRecurrenceState", m_options(m_appointmentsIndex, m_apptOption_recurrenceState))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeRequiredAttendees", m_options(m_appointmentsIndex, m_apptOption_requiredAttendees))
 
         ' Tasks use row 3 throughout.
         index = 0
         ' Tasks
-        If m_duplicatesFolderList(3) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "FolderCount", m_duplicatesFolderList(3).Count)
-            With m_duplicatesFolderList(3).GetEnumerator
+        If m_duplicatesFolderList(m_tasksIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "FolderCount", m_duplicatesFolderList(m_tasksIndex).Count)
+            With m_duplicatesFolderList(m_tasksIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "FolderName" & index, .Value.Name)
@@ -231,28 +231,28 @@ Partial Public Class UC1
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "DuplicatesMove", "True")
         End If
 
-        If m_moveToFolderList(3) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderName", m_moveToFolderList(3)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderEntryId", m_moveToFolderList(3)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderStoreId", m_moveToFolderList(3)(0).StoreId)
+        If m_moveToFolderList(m_tasksIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderName", m_moveToFolderList(m_tasksIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderEntryId", m_moveToFolderList(m_tasksIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderStoreId", m_moveToFolderList(m_tasksIndex)(0).StoreId)
         End If
 
 
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeSubject", m_options(3, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeDueDate", m_options(3, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeStartDate", m_options(3, 3))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeStatus", m_options(3, 4))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeImportance", m_options(3, 5))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludePercentComplete", m_options(3, 6))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeOwner", m_options(3, 7))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeBody", m_options(3, 8))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeSubject", m_options(m_tasksIndex, m_taskOption_subject))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeDueDate", m_options(m_tasksIndex, m_taskOption_dueDate))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeStartDate", m_options(m_tasksIndex, m_taskOption_startDate))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeStatus", m_options(m_tasksIndex, m_taskOption_status))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeImportance", m_options(m_tasksIndex, m_taskOption_importance))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludePercentComplete", m_options(m_tasksIndex, m_taskOption_percentComplete))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeOwner", m_options(m_tasksIndex, m_taskOption_owner))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeBody", m_options(m_tasksIndex, m_taskOption_body))
 
         ' Notes use row 4 and have only three option columns.
         index = 0
         ' Notes 
-        If m_duplicatesFolderList(4) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "FolderCount", m_duplicatesFolderList(4).Count)
-            With m_duplicatesFolderList(4).GetEnumerator
+        If m_duplicatesFolderList(m_notesIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "FolderCount", m_duplicatesFolderList(m_notesIndex).Count)
+            With m_duplicatesFolderList(m_notesIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "FolderName" & index, .Value.Name)
@@ -275,22 +275,22 @@ Partial Public Class UC1
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "DuplicatesMove", "True")
         End If
 
-        If m_moveToFolderList(4) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderName", m_moveToFolderList(4)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderEntryId", m_moveToFolderList(4)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderStoreId", m_moveToFolderList(4)(0).StoreId)
+        If m_moveToFolderList(m_notesIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderName", m_moveToFolderList(m_notesIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderEntryId", m_moveToFolderList(m_notesIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderStoreId", m_moveToFolderList(m_notesIndex)(0).StoreId)
         End If
 
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeSubject", m_options(4, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeColor", m_options(4, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeBody", m_options(4, 3))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeSubject", m_options(m_notesIndex, m_noteOption_subject))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeColor", m_options(m_notesIndex, m_noteOption_color))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeBody", m_options(m_notesIndex, m_noteOption_body))
 
         ' Journals use row 5 throughout.
         index = 0
         ' Journals
-        If m_duplicatesFolderList(5) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "FolderCount", m_duplicatesFolderList(5).Count)
-            With m_duplicatesFolderList(5).GetEnumerator
+        If m_duplicatesFolderList(m_journalsIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "FolderCount", m_duplicatesFolderList(m_journalsIndex).Count)
+            With m_duplicatesFolderList(m_journalsIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "FolderName" & index, .Value.Name)
@@ -313,27 +313,27 @@ Partial Public Class UC1
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "DuplicatesMove", "True")
         End If
 
-        If m_moveToFolderList(5) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderName", m_moveToFolderList(5)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderEntryId", m_moveToFolderList(5)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderStoreId", m_moveToFolderList(5)(0).StoreId)
+        If m_moveToFolderList(m_journalsIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderName", m_moveToFolderList(m_journalsIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderEntryId", m_moveToFolderList(m_journalsIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderStoreId", m_moveToFolderList(m_journalsIndex)(0).StoreId)
         End If
 
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeSubject", m_options(5, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeBody", m_options(5, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeAttachmentsCount", m_options(5, 3))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeCategories", m_options(5, 4))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeStart", m_options(5, 5))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeEnd", m_options(5, 6))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeContactNames", m_options(5, 7))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeSubject", m_options(m_journalsIndex, m_journalOption_subject))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeBody", m_options(m_journalsIndex, m_journalOption_body))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeAttachmentsCount", m_options(m_journalsIndex, m_journalOption_attachmentsCount))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeCategories", m_options(m_journalsIndex, m_journalOption_categories))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeStart", m_options(m_journalsIndex, m_journalOption_start))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeEnd", m_options(m_journalsIndex, m_journalOption_end))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeContactNames", m_options(m_journalsIndex, m_journalOption_contactNames))
 
         ' Posts use row 6. Their option columns 1 to 7 carry the same keys as mail columns 1 to 7,
         ' with no recipients entry.
         index = 0
         ' Posts
-        If m_duplicatesFolderList(6) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "FolderCount", m_duplicatesFolderList(6).Count)
-            With m_duplicatesFolderList(6).GetEnumerator
+        If m_duplicatesFolderList(m_postsIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "FolderCount", m_duplicatesFolderList(m_postsIndex).Count)
+            With m_duplicatesFolderList(m_postsIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "FolderName" & index, .Value.Name)
@@ -356,28 +356,28 @@ Partial Public Class UC1
             SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "DuplicatesMove", "True")
         End If
 
-        If m_moveToFolderList(6) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderName", m_moveToFolderList(6)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderEntryId", m_moveToFolderList(6)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderStoreId", m_moveToFolderList(6)(0).StoreId)
+        If m_moveToFolderList(m_postsIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderName", m_moveToFolderList(m_postsIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderEntryId", m_moveToFolderList(m_postsIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderStoreId", m_moveToFolderList(m_postsIndex)(0).StoreId)
         End If
 
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSubject", m_options(6, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeBody", m_options(6, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeAttachmentsCount", m_options(6, 3))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSenderName", m_options(6, 4))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeImportance", m_options(6, 5))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSentTime", m_options(6, 6))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeReceivedTime", m_options(6, 7))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSubject", m_options(m_postsIndex, m_postOption_subject))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeBody", m_options(m_postsIndex, m_postOption_body))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeAttachmentsCount", m_options(m_postsIndex, m_postOption_attachmentsCount))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSenderName", m_options(m_postsIndex, m_postOption_senderName))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeImportance", m_options(m_postsIndex, m_postOption_importance))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSentTime", m_options(m_postsIndex, m_postOption_sentTime))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeReceivedTime", m_options(m_postsIndex, m_postOption_receivedTime))
 
         ' The cross-folder section uses row 7 for its scan folders, moves and options.
         index = 0
         ' Across folders
-        If m_duplicatesFolderList(7) IsNot Nothing Then
+        If m_duplicatesFolderList(m_acrossIndex) IsNot Nothing Then
             ' This section holds two separate folder lists. This one is stored under FolderCount
             ' and FolderName<n>.
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "FolderCount", m_duplicatesFolderList(7).Count)
-            With m_duplicatesFolderList(7).GetEnumerator
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "FolderCount", m_duplicatesFolderList(m_acrossIndex).Count)
+            With m_duplicatesFolderList(m_acrossIndex).GetEnumerator
                 While .MoveNext
                     With .Current
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "FolderName" & index, .Value.Name)
@@ -429,22 +429,22 @@ Partial Public Class UC1
 
         ' As in the other sections, only the first move-to entry is saved, and a list that is
         ' Nothing keeps the earlier MoveTo keys.
-        If m_moveToFolderList(7) IsNot Nothing Then
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderName", m_moveToFolderList(7)(0).Name)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderEntryId", m_moveToFolderList(7)(0).EntryId)
-            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderStoreId", m_moveToFolderList(7)(0).StoreId)
+        If m_moveToFolderList(m_acrossIndex) IsNot Nothing Then
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderName", m_moveToFolderList(m_acrossIndex)(0).Name)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderEntryId", m_moveToFolderList(m_acrossIndex)(0).EntryId)
+            SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderStoreId", m_moveToFolderList(m_acrossIndex)(0).StoreId)
         End If
 
         ' The cross-folder option columns 1 to 7 use the same keys as the posts section, and
         ' column 8 the recipients key of the mail section.
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSubject", m_options(7, 1))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeBody", m_options(7, 2))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeAttachmentsCount", m_options(7, 3))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSenderName", m_options(7, 4))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeImportance", m_options(7, 5))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSentTime", m_options(7, 6))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeReceivedTime", m_options(7, 7))
-        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeRecipientsName", m_options(7, 8))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSubject", m_options(m_acrossIndex, m_acrossOption_subject))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeBody", m_options(m_acrossIndex, m_acrossOption_body))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeAttachmentsCount", m_options(m_acrossIndex, m_acrossOption_attachmentsCount))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSenderName", m_options(m_acrossIndex, m_acrossOption_senderName))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeImportance", m_options(m_acrossIndex, m_acrossOption_importance))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSentTime", m_options(m_acrossIndex, m_acrossOption_sentTime))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeReceivedTime", m_options(m_acrossIndex, m_acrossOption_receivedTime))
+        SaveSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeRecipientsName", m_options(m_acrossIndex, m_acrossOption_recipientsName))
 
         ' This is cleared only after the last write succeeds. On any error the page stays dirty,
         ' and that is the only sign the caller gets that Apply failed.

@@ -25,13 +25,13 @@ Partial Public Class UC1
             If match Then : lastLine = 11
                 ' Each option is enabled only by the exact string "True"; column 1 is subject, 2
                 ' location, 3 start, 4 end, 5 body, 6 categories, 7 recurrence, 8 attendees.
-                If m_options(2, 1) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_subject) = "True" Then
                     If item.Subject <> duplicatedItem.Subject Then match = False
                 End If
             End If
 
             If match Then : lastLine = 14
-                If m_options(2, 3) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_start) = "True" Then
                     ' A failed start-time DateDiff is cleared and the start times count as
                     ' different.
                     On Error Resume Next ' if dates are too large OL throws an exception
@@ -58,7 +58,7 @@ Partial Public Class UC1
             End If
 
             If match Then : lastLine = 16
-                If m_options(2, 4) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_end) = "True" Then
                     ' Unlike the start time, an error here goes to EH and the function returns 2.
                     Dim numSeconds As Integer
                     numSeconds = Math.Abs(DateDiff(DateInterval.Second, item.End, duplicatedItem.End))
@@ -71,13 +71,13 @@ Partial Public Class UC1
             End If
 
             If match Then : lastLine = 22
-                If m_options(2, 7) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_recurrenceState) = "True" Then
                     If item.RecurrenceState <> duplicatedItem.RecurrenceState Then match = False : WriteToLog("CompareAppointments", rslt) : WriteToLog("CompareAppointments", "Recurrence states are different")
                 End If
             End If
 
             If match Then : lastLine = 24
-                If m_options(2, 8) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_requiredAttendees) = "True" Then
                     ' Attendees are compared as whole strings, so the same people listed in a
                     ' different order count as different.
                     If item.RequiredAttendees <> duplicatedItem.RequiredAttendees Then match = False : WriteToLog("CompareAppointments", rslt) : WriteToLog("CompareAppointments", "Required attendees are different")
@@ -85,7 +85,7 @@ Partial Public Class UC1
             End If
 
             If match Then : lastLine = 26
-                If m_options(2, 2) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_location) = "True" Then
                     ' added processing to remove characters from the locations
                     Dim loc1 As String
                     Dim loc2 As String
@@ -98,7 +98,7 @@ Partial Public Class UC1
             End If
 
             If match Then : lastLine = 18
-                If m_options(2, 5) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_body) = "True" Then
                     ' These finer codes record which read or Strip call failed on the body.
                     lastLine = 182
                     Dim bod1 As String = item.body
@@ -114,7 +114,7 @@ Partial Public Class UC1
             End If
 
             If match Then : lastLine = 20
-                If m_options(2, 6) = "True" Then
+                If m_options(m_appointmentsIndex, m_apptOption_categories) = "True" Then
                     If item.Categories <> duplicatedItem.Categories Then match = False : WriteToLog("CompareAppointments", rslt) : WriteToLog("CompareAppointments", "Categories are different")
                 End If
             End If

@@ -183,24 +183,24 @@ Err_ReadContents:
             Dim myList As C1.Win.C1List.C1List = Nothing
 
             ' Tab index 0 to 7 selects the folder list of the matching item-type tab.
-            myTab = CInt(vsIndexTab1.SelectedIndex)
+            myTab = vsIndexTab1.SelectedIndex
 
             Select Case myTab
-                Case 0
+                Case m_emailIndex
                     myList = lstFolderName1
-                Case 1
+                Case m_contactsIndex
                     myList = lstFolderName2
-                Case 2
+                Case m_appointmentsIndex
                     myList = lstFolderName3
-                Case 3
+                Case m_tasksIndex
                     myList = lstFolderName4
-                Case 4
+                Case m_notesIndex
                     myList = lstFolderName5
-                Case 5
+                Case m_journalsIndex
                     myList = lstFolderName6
-                Case 6
+                Case m_postsIndex
                     myList = lstFolderName7
-                Case 7
+                Case m_acrossIndex
                     myList = lstFolderName8
             End Select
 
@@ -259,21 +259,21 @@ Err_cmdDuplicatesFolder_Click:
             myDic = m_duplicatesFolderList(myTab)
             Dim myList As C1.Win.C1List.C1List = Nothing
 
-            If myTab = 0 Then
+            If myTab = m_emailIndex Then
                 myList = lstFolderName1
-            ElseIf myTab = 1 Then
+            ElseIf myTab = m_contactsIndex Then
                 myList = lstFolderName2
-            ElseIf myTab = 2 Then
+            ElseIf myTab = m_appointmentsIndex Then
                 myList = lstFolderName3
-            ElseIf myTab = 3 Then
+            ElseIf myTab = m_tasksIndex Then
                 myList = lstFolderName4
-            ElseIf myTab = 4 Then
+            ElseIf myTab = m_notesIndex Then
                 myList = lstFolderName5
-            ElseIf myTab = 5 Then
+            ElseIf myTab = m_journalsIndex Then
                 myList = lstFolderName6
-            ElseIf myTab = 6 Then
+            ElseIf myTab = m_postsIndex Then
                 myList = lstFolderName7
-            ElseIf myTab = 7 Then
+            ElseIf myTab = m_acrossIndex Then
                 myList = lstFolderName8
             End If
 
@@ -391,42 +391,42 @@ Err_cmdAcrossDuplicatesFolder_Click:
         Dim optDelete As RadioButton = Nothing
         Dim cmdMoveTo As C1.Win.C1Input.C1Button = Nothing
 
-        If myTab = 0 Then
+        If myTab = m_emailIndex Then
             txtMoveTo = txtMoveTo1
             optMove = optMove1
             optDelete = optDelete1
             cmdMoveTo = cmdMoveTo1
-        ElseIf myTab = 1 Then
+        ElseIf myTab = m_contactsIndex Then
             txtMoveTo = txtMoveTo2
             optMove = optMove2
             optDelete = optDelete2
             cmdMoveTo = cmdMoveTo2
-        ElseIf myTab = 2 Then
+        ElseIf myTab = m_appointmentsIndex Then
             txtMoveTo = txtMoveTo3
             optMove = optMove3
             optDelete = optDelete3
             cmdMoveTo = cmdMoveTo3
-        ElseIf myTab = 3 Then
+        ElseIf myTab = m_tasksIndex Then
             txtMoveTo = txtMoveTo4
             optMove = optMove4
             optDelete = optDelete4
             cmdMoveTo = cmdMoveTo4
-        ElseIf myTab = 4 Then
+        ElseIf myTab = m_notesIndex Then
             txtMoveTo = txtMoveTo5
             optMove = optMove5
             optDelete = optDelete5
             cmdMoveTo = cmdMoveTo5
-        ElseIf myTab = 5 Then
+        ElseIf myTab = m_journalsIndex Then
             txtMoveTo = txtMoveTo6
             optMove = optMove6
             optDelete = optDelete6
             cmdMoveTo = cmdMoveTo6
-        ElseIf myTab = 6 Then
+        ElseIf myTab = m_postsIndex Then
             txtMoveTo = txtMoveTo7
             optMove = optMove7
             optDelete = optDelete7
             cmdMoveTo = cmdMoveTo7
-        ElseIf myTab = 7 Then
+        ElseIf myTab = m_acrossIndex Then
             txtMoveTo = txtMoveTo8
             optMove = optMove8
             optDelete = optDelete8
@@ -446,7 +446,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
         If Not myFolder Is Nothing Then
             '++++++++++++++++++++++++++++++++++++++++
             'check to make sure we are moving to the same type of folder as the original
-            If myTab = 0 Then
+            If myTab = m_emailIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olMailItem Then
                     ' The warning is string 84, then the folder name, then a type-specific
                     ' string, with string 85 as the caption.
@@ -458,7 +458,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                         Exit Sub
                     End If
                 End If
-            ElseIf myTab = 1 Then
+            ElseIf myTab = m_contactsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olContactItem Then
                     Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(87)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
                     If myResult = MsgBoxResult.No Then
@@ -468,7 +468,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                         Exit Sub
                     End If
                 End If
-            ElseIf myTab = 2 Then
+            ElseIf myTab = m_appointmentsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olAppointmentItem Then
                     Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(88)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
                     If myResult = MsgBoxResult.No Then
@@ -478,7 +478,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                         Exit Sub
                     End If
                 End If
-            ElseIf myTab = 3 Then
+            ElseIf myTab = m_tasksIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olTaskItem Then
                     Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(127)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
                     If myResult = MsgBoxResult.No Then
@@ -488,7 +488,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                         Exit Sub
                     End If
                 End If
-            ElseIf myTab = 4 Then
+            ElseIf myTab = m_notesIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olNoteItem Then
                     Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(128)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
                     If myResult = MsgBoxResult.No Then
@@ -498,7 +498,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                         Exit Sub
                     End If
                 End If
-            ElseIf myTab = 5 Then
+            ElseIf myTab = m_journalsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olJournalItem Then
                     Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(129)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
                     If myResult = MsgBoxResult.No Then
@@ -508,7 +508,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                         Exit Sub
                     End If
                 End If
-            ElseIf myTab = 6 Then
+            ElseIf myTab = m_postsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olPostItem Then
                     Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(130)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
                     If myResult = MsgBoxResult.No Then
@@ -518,7 +518,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                         Exit Sub
                     End If
                 End If
-            ElseIf myTab = 7 Then
+            ElseIf myTab = m_acrossIndex Then
                 ' Tab 7 checks for mail items, the same as tab 0, but uses its own message
                 ' string, 131.
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olMailItem Then

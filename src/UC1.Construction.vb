@@ -11,12 +11,12 @@ Partial Public Class UC1
     ''' <summary>
     ''' VB bounds are upper indexes: 9 option sets (0-8) of 15 values (0-14).
     ''' </summary>
-    Private m_options(8, 14) As String
+    Private m_options(m_totalIndex, 14) As String
     ''' <summary>
     ''' One slot per option set; each starts as Nothing until assigned.
     ''' </summary>
-    Private m_duplicatesFolderList(8) As Dictionary(Of String, CFolder)
-    Private m_moveToFolderList(8) As Collection(Of CFolder)
+    Private m_duplicatesFolderList(m_totalIndex) As Dictionary(Of String, CFolder)
+    Private m_moveToFolderList(m_totalIndex) As Collection(Of CFolder)
 
     Public Sub New()
         InitializeComponent()

@@ -69,7 +69,7 @@ Partial Public Class UC1
             ' differing field ends the comparison, so this order decides which difference gets
             ' logged.
             If match Then
-                If m_options(1, 11) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_lastName) = "True" Then
                     lLineNumber = 112
                     mStrip1 = Strip(item.LastName)
                     lLineNumber = 114
@@ -85,7 +85,7 @@ Partial Public Class UC1
 
             lLineNumber = 120
             If match Then
-                If m_options(1, 1) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_firstName) = "True" Then
                     lLineNumber = 122
                     mStrip1 = Strip(item.FirstName)
                     lLineNumber = 124
@@ -101,7 +101,7 @@ Partial Public Class UC1
 
             If match Then
                 lLineNumber = 12
-                If m_options(1, 2) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_companyName) = "True" Then
                     mCompValue = Strip(item.CompanyName)
                     dCompValue = Strip(duplicatedItem.CompanyName)
                     If mCompValue <> dCompValue Then
@@ -113,7 +113,7 @@ Partial Public Class UC1
             If match Then
                 ' if want to compare file as
                 lLineNumber = 13
-                If m_options(1, 12) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_fileAs) = "True" Then
                     ' if the file as strings are different
                     If item.FileAs <> duplicatedItem.FileAs Then
                         match = False
@@ -125,7 +125,7 @@ Partial Public Class UC1
 
             If match Then
                 lLineNumber = 14
-                If m_options(1, 3) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_businessAddr) = "True" Then
                     ' see if strings match besides newline chars
                     mCompValue = StripCrLf(item.BusinessAddress)
                     dCompValue = StripCrLf(duplicatedItem.BusinessAddress)
@@ -141,7 +141,7 @@ Partial Public Class UC1
             ' compare Home Addresses
             If match Then
                 lLineNumber = 16
-                If m_options(1, 4) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_homeAddr) = "True" Then
                     ' see if strings match besides newline chars
                     mCompValue = StripCrLf(item.HomeAddress)
                     dCompValue = StripCrLf(duplicatedItem.HomeAddress)
@@ -158,7 +158,7 @@ Partial Public Class UC1
             ' log two differences. The e-mail and home-phone blocks behave the same way.
             If match Then
                 lLineNumber = 18
-                If m_options(1, 5) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_businessPhone) = "True" Then
                     ' compare without dashes or parens
                     mCompValue = StripPunctuation(item.BusinessTelephoneNumber)
                     dCompValue = StripPunctuation(duplicatedItem.BusinessTelephoneNumber)
@@ -181,7 +181,7 @@ Partial Public Class UC1
 
             If match Then
                 lLineNumber = 20
-                If m_options(1, 6) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_businessFax) = "True" Then
                     ' compare without dashes or parens
                     mCompValue = StripPunctuation(item.BusinessFaxNumber)
                     dCompValue = StripPunctuation(duplicatedItem.BusinessFaxNumber)
@@ -196,7 +196,7 @@ Partial Public Class UC1
 
             If match Then
                 lLineNumber = 23
-                If m_options(1, 8) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_email) = "True" Then
                     ' compare email addresses
                     If item.Email1Address <> duplicatedItem.Email1Address Then
                         match = False
@@ -219,7 +219,7 @@ Partial Public Class UC1
 
             If match Then
                 lLineNumber = 26
-                If m_options(1, 9) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_homePhone) = "True" Then
                     ' compare without dashes or parens
                     mCompValue = StripPunctuation(item.HomeTelephoneNumber)
                     dCompValue = StripPunctuation(duplicatedItem.HomeTelephoneNumber)
@@ -243,7 +243,7 @@ Partial Public Class UC1
 
             If match Then
                 lLineNumber = 30
-                If m_options(1, 10) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_mobilePhone) = "True" Then
                     ' compare without dashes or parens
                     mCompValue = StripPunctuation(item.MobileTelephoneNumber)
                     dCompValue = StripPunctuation(duplicatedItem.MobileTelephoneNumber)
@@ -259,7 +259,7 @@ Partial Public Class UC1
             If match Then
                 lLineNumber = 22
                 ' The body is compared last, after every cheaper field has matched.
-                If m_options(1, 7) = "True" Then
+                If m_options(m_contactsIndex, m_contactOption_notesArea) = "True" Then
                     ' see if strings match besides newline chars
                     bodyMatch = Strip(item.body)
                     bodyDup = Strip(duplicatedItem.body)

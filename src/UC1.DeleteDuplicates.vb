@@ -59,21 +59,21 @@ Partial Public Class UC1
     Private Sub vsIndexTab1_SelectedIndexChanging(ByVal sender As Object, ByVal e As SelectedIndexChangingEventArgs) Handles vsIndexTab1.SelectedIndexChanging
         ' m_section names the settings section used for GetSetting and for logging. It changes
         ' before the new tab shows. An index outside 0-7 leaves it unchanged.
-        If e.NewIndex = 0 Then
+        If e.NewIndex = m_emailIndex Then
             m_section = "DuplicateEmailEliminator"
-        ElseIf e.NewIndex = 1 Then
+        ElseIf e.NewIndex = m_contactsIndex Then
             m_section = "DuplicateContactsEliminator"
-        ElseIf e.NewIndex = 2 Then
+        ElseIf e.NewIndex = m_appointmentsIndex Then
             m_section = "DuplicateAppointmentsEliminator"
-        ElseIf e.NewIndex = 3 Then
+        ElseIf e.NewIndex = m_tasksIndex Then
             m_section = "DuplicateEliminatorTasks"
-        ElseIf e.NewIndex = 4 Then
+        ElseIf e.NewIndex = m_notesIndex Then
             m_section = "DuplicateEliminatorNotes"
-        ElseIf e.NewIndex = 5 Then
+        ElseIf e.NewIndex = m_journalsIndex Then
             m_section = "DuplicateEliminatorJournals"
-        ElseIf e.NewIndex = 6 Then
+        ElseIf e.NewIndex = m_postsIndex Then
             m_section = "DuplicateEliminatorPosts"
-        ElseIf e.NewIndex = 7 Then
+        ElseIf e.NewIndex = m_acrossIndex Then
             m_section = "DuplicateEliminatorAcross"
         End If
     End Sub
@@ -115,42 +115,42 @@ Partial Public Class UC1
 
         'Find which tab is being used for their setting that is selected them assign the
         'various textboxes, buttons, etc...
-        If vsIndexTab = 0 Then
+        If vsIndexTab = m_emailIndex Then
             moveToTxtBox = txtMoveTo1
             deleteBtn = cmdDelete1
             moveToOpt = optDelete1
             folderLbl = lblFolderName1
-        ElseIf vsIndexTab = 1 Then
+        ElseIf vsIndexTab = m_contactsIndex Then
             moveToTxtBox = txtMoveTo2
             deleteBtn = cmdDelete2
             moveToOpt = optDelete2
             folderLbl = lblFolderName2
-        ElseIf vsIndexTab = 2 Then
+        ElseIf vsIndexTab = m_appointmentsIndex Then
             moveToTxtBox = txtMoveTo3
             deleteBtn = cmdDelete3
             moveToOpt = optDelete3
             folderLbl = lblFolderName3
-        ElseIf vsIndexTab = 3 Then
+        ElseIf vsIndexTab = m_tasksIndex Then
             moveToTxtBox = txtMoveTo4
             deleteBtn = cmdDelete4
             moveToOpt = optDelete4
             folderLbl = lblFolderName4
-        ElseIf vsIndexTab = 4 Then
+        ElseIf vsIndexTab = m_notesIndex Then
             moveToTxtBox = txtMoveTo5
             deleteBtn = cmdDelete5
             moveToOpt = optDelete5
             folderLbl = lblFolderName5
-        ElseIf vsIndexTab = 5 Then
+        ElseIf vsIndexTab = m_journalsIndex Then
             moveToTxtBox = txtMoveTo6
             deleteBtn = cmdDelete6
             moveToOpt = optDelete6
             folderLbl = lblFolderName6
-        ElseIf vsIndexTab = 6 Then
+        ElseIf vsIndexTab = m_postsIndex Then
             moveToTxtBox = txtMoveTo7
             deleteBtn = cmdDelete7
             moveToOpt = optDelete7
             folderLbl = lblFolderName7
-        ElseIf vsIndexTab = 7 Then
+        ElseIf vsIndexTab = m_acrossIndex Then
             moveToTxtBox = txtMoveTo8
             deleteBtn = cmdDelete8
             moveToOpt = optDelete8
@@ -214,7 +214,7 @@ Partial Public Class UC1
         ' Across folders, every folder in the top list is compared with every folder in
         ' m_duplicatesAcrossFolderList. The work grows as the product, so 3 top folders and 4
         ' bottom folders give up to 12 passes.
-        If indexType = 7 Then  'Most messy and time consuming part: Across folders.
+        If indexType = m_acrossIndex Then  'Most messy and time consuming part: Across folders.
             lineNumber = 8
             ' False starts a fresh report for the across-folder run. Later WriteToLog calls append
             ' to it.
@@ -245,9 +245,9 @@ Partial Public Class UC1
                                         If outlookFolder.DefaultItemType = Outlook.OlItemType.olPostItem Then
                                             ' The folder's default item type is checked here, and
                                             ' both branches make the same call with index 7.
-                                            duplicatesEliminated = EliminateDuplicates(7, outlookFolder, moveToFolder)
+                                            duplicatesEliminated = EliminateDuplicates(m_acrossIndex, outlookFolder, moveToFolder)
                                         Else
-                                            duplicatesEliminated = EliminateDuplicates(7, outlookFolder, moveToFolder)
+                                            duplicatesEliminated = EliminateDuplicates(m_acrossIndex, outlookFolder, moveToFolder)
                                         End If
                                     End If
                                 End If
@@ -313,21 +313,21 @@ Partial Public Class UC1
         Else
             Dim msgTemp As String = ""
             'Print Message to label on each tab
-            If indexType = 0 Then
+            If indexType = m_emailIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 112)
-            ElseIf indexType = 1 Then
+            ElseIf indexType = m_contactsIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 113)
-            ElseIf indexType = 2 Then
+            ElseIf indexType = m_appointmentsIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 114)
-            ElseIf indexType = 3 Then
+            ElseIf indexType = m_tasksIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 122)
-            ElseIf indexType = 4 Then
+            ElseIf indexType = m_notesIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 123)
-            ElseIf indexType = 5 Then
+            ElseIf indexType = m_journalsIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 124)
-            ElseIf indexType = 6 Then
+            ElseIf indexType = m_postsIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 125)
-            ElseIf indexType = 7 Then
+            ElseIf indexType = m_acrossIndex Then
                 msgTemp = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 126)
             End If
 
@@ -345,7 +345,7 @@ Partial Public Class UC1
             End If
             lineNumber = 46
             'Separate between cases, for across folders as it is calculated differently.
-            If indexType = 7 Then
+            If indexType = m_acrossIndex Then
                 numDuplicatesAcrossFoldersSelected = m_duplicatesAcrossFolderList.Count
             Else
                 numDuplicatesAcrossFoldersSelected = duplicateFolderList.Count
@@ -470,22 +470,22 @@ local_err:
         Dim sortField As String
 
         'consider all fields that the user wants to search to eliminate duplicate items
-        If m_options(1, 2) = "True" Then            'CompanyName
+        If m_options(m_contactsIndex, m_contactOption_companyName) = "True" Then            'CompanyName
             sortField = "[CompanyName]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(1, 11) = "True" Then            'LastName
+        If m_options(m_contactsIndex, m_contactOption_lastName) = "True" Then            'LastName
             sortField = "[LastName]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(1, 1) = "True" Then             'FirstName
+        If m_options(m_contactsIndex, m_contactOption_firstName) = "True" Then             'FirstName
             sortField = "[FirstName]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(1, 12) = "True" Then            'FileAs
+        If m_options(m_contactsIndex, m_contactOption_fileAs) = "True" Then            'FileAs
             sortField = "[FileAs]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
@@ -493,17 +493,17 @@ local_err:
 
         ' The first index of m_options is the tab index, 1 for contacts. The second index is the
         ' field option on that tab.
-        If m_options(1, 8) = "True" Then            'Email1Address
+        If m_options(m_contactsIndex, m_contactOption_email) = "True" Then            'Email1Address
             sortField = "[Email1Address]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(1, 8) = "True" Then            'Email2Address
+        If m_options(m_contactsIndex, m_contactOption_email) = "True" Then            'Email2Address
             sortField = "[Email2Address]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(1, 8) = "True" Then             'Email3Address
+        If m_options(m_contactsIndex, m_contactOption_email) = "True" Then             'Email3Address
             sortField = "[Email3Address]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
@@ -522,37 +522,37 @@ local_err:
         Dim sortField As String
 
         'consider all fields that the user wants to search to eliminate duplicate items
-        If m_options(0, 1) = "True" Then            'Subject
+        If m_options(m_emailIndex, m_emailOption_subject) = "True" Then            'Subject
             sortField = "[Subject]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(0, 7) = "True" Then            'ReceivedTime
+        If m_options(m_emailIndex, m_emailOption_receivedTime) = "True" Then            'ReceivedTime
             sortField = "[ReceivedTime]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(0, 4) = "True" Then            'SenderName
+        If m_options(m_emailIndex, m_emailOption_senderName) = "True" Then            'SenderName
             sortField = "[SenderName]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(0, 5) = "True" Then             'Importance
+        If m_options(m_emailIndex, m_emailOption_importance) = "True" Then             'Importance
             sortField = "[Importance]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(0, 6) = "True" Then             'SentOn(Date)
+        If m_options(m_emailIndex, m_emailOption_sentTime) = "True" Then             'SentOn(Date)
             sortField = "[SentOn]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(0, 8) = "True" Then             'To
+        If m_options(m_emailIndex, m_emailOption_recipientsName) = "True" Then             'To
             sortField = "[To]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(0, 2) = "True" Then            'Body
+        If m_options(m_emailIndex, m_emailOption_body) = "True" Then            'Body
             sortField = "[Body]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
@@ -572,33 +572,33 @@ local_err:
         Dim sortField As String
 
         'consider all fields that the user wants to search to eliminate duplicate items
-        If m_options(2, 1) = "True" Then            'Subject
+        If m_options(m_appointmentsIndex, m_apptOption_subject) = "True" Then            'Subject
             sortField = "[Subject]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(2, 3) = "True" Then            'Start
+        If m_options(m_appointmentsIndex, m_apptOption_start) = "True" Then            'Start
             sortField = "[Start]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(2, 4) = "True" Then            'End
+        If m_options(m_appointmentsIndex, m_apptOption_end) = "True" Then            'End
             sortField = "[End]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(2, 8) = "True" Then             'RequiredAttendees
+        If m_options(m_appointmentsIndex, m_apptOption_requiredAttendees) = "True" Then             'RequiredAttendees
             sortField = "[RequiredAttendees]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
 
-        If m_options(2, 2) = "True" Then             'Location
+        If m_options(m_appointmentsIndex, m_apptOption_location) = "True" Then             'Location
             sortField = "[Location]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(2, 5) = "True" Then            'Body
+        If m_options(m_appointmentsIndex, m_apptOption_body) = "True" Then            'Body
             sortField = "[body]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
@@ -618,43 +618,43 @@ local_err:
         Dim sortField As String
 
         'consider all fields that the user wants to search to eliminate duplicate items
-        If m_options(3, 1) = "True" Then            'Subject
+        If m_options(m_tasksIndex, m_taskOption_subject) = "True" Then            'Subject
             sortField = "[Subject]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(3, 2) = "True" Then            'DueDate
+        If m_options(m_tasksIndex, m_taskOption_dueDate) = "True" Then            'DueDate
             sortField = "[DueDate]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(3, 3) = "True" Then             'StartDate
+        If m_options(m_tasksIndex, m_taskOption_startDate) = "True" Then             'StartDate
             sortField = "[StartDate]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(3, 4) = "True" Then            'Status
+        If m_options(m_tasksIndex, m_taskOption_status) = "True" Then            'Status
             sortField = "[Status]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
 
-        If m_options(3, 5) = "True" Then             'Importance
+        If m_options(m_tasksIndex, m_taskOption_importance) = "True" Then             'Importance
             sortField = "[Importance]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(3, 6) = "True" Then            'PercentComplete
+        If m_options(m_tasksIndex, m_taskOption_percentComplete) = "True" Then            'PercentComplete
             sortField = "[PercentComplete]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(3, 7) = "True" Then             'Owner
+        If m_options(m_tasksIndex, m_taskOption_owner) = "True" Then             'Owner
             sortField = "[Owner]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(3, 8) = "True" Then             'Body
+        If m_options(m_tasksIndex, m_taskOption_body) = "True" Then             'Body
             sortField = "[Body]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
@@ -674,17 +674,17 @@ local_err:
         Dim sortField As String
 
         'consider all fields that the user wants to search to eliminate duplicate items
-        If m_options(4, 1) = "True" Then            'Subject
+        If m_options(m_notesIndex, m_noteOption_subject) = "True" Then            'Subject
             sortField = "[Subject]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(4, 2) = "True" Then            'Color
+        If m_options(m_notesIndex, m_noteOption_color) = "True" Then            'Color
             sortField = "[Color]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If
 
-        If m_options(4, 3) = "True" Then             'Body
+        If m_options(m_notesIndex, m_noteOption_body) = "True" Then             'Body
             sortField = "[Body]"
             strTemp = SmartAppendSortField(strTemp, sortField)
         End If

@@ -13,26 +13,26 @@ Partial Public Class UC1
         myString = ""
         ' Options hold the strings "True" or something else, and row 5 holds the journal fields.
         ' If no field is ticked the result is "", which the caller treats as nothing selected.
-        If m_options(5, 1) = "True" Then
+        If m_options(m_journalsIndex, m_journalOption_subject) = "True" Then
             tempString = "[Subject]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(5, 2) = "True" Then
+        If m_options(m_journalsIndex, m_journalOption_body) = "True" Then
             tempString = "[Body]"
             myString = SmartAppendSortField(myString, tempString)
 
         End If
-        If m_options(5, 5) = "True" Then
+        If m_options(m_journalsIndex, m_journalOption_start) = "True" Then
             tempString = "[Start]"
             myString = SmartAppendSortField(myString, tempString)
 
         End If
-        If m_options(5, 6) = "True" Then
+        If m_options(m_journalsIndex, m_journalOption_end) = "True" Then
             tempString = "[End]"
             myString = SmartAppendSortField(myString, tempString)
 
         End If
-        If m_options(5, 7) = "True" Then
+        If m_options(m_journalsIndex, m_journalOption_contactNames) = "True" Then
             tempString = "[ContactNames]"
             myString = SmartAppendSortField(myString, tempString)
 
@@ -48,29 +48,29 @@ Partial Public Class UC1
         myString = ""
         ' The fields are added in the order these checks appear, not by column number, so Body
         ' always sorts last.
-        If m_options(6, 1) = "True" Then
+        If m_options(m_postsIndex, m_postOption_subject) = "True" Then
             tempString = "[Subject]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(6, 7) = "True" Then
+        If m_options(m_postsIndex, m_postOption_receivedTime) = "True" Then
             tempString = "[ReceivedTime]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(6, 4) = "True" Then
+        If m_options(m_postsIndex, m_postOption_senderName) = "True" Then
             tempString = "[SenderName]"
             myString = SmartAppendSortField(myString, tempString)
         End If
 
-        If m_options(6, 5) = "True" Then
+        If m_options(m_postsIndex, m_postOption_importance) = "True" Then
             tempString = "[Importance]"
             myString = SmartAppendSortField(myString, tempString)
         End If
 
-        If m_options(6, 6) = "True" Then
+        If m_options(m_postsIndex, m_postOption_sentTime) = "True" Then
             tempString = "[SentOn]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(6, 2) = "True" Then
+        If m_options(m_postsIndex, m_postOption_body) = "True" Then
             tempString = "[Body]"
             myString = SmartAppendSortField(myString, tempString)
 
@@ -85,33 +85,33 @@ Partial Public Class UC1
         myString = ""
         ' The across-folder sort reads row 0, the same row as the email options, and adds [To]
         ' before [Body].
-        If m_options(0, 1) = "True" Then
+        If m_options(m_emailIndex, m_emailOption_subject) = "True" Then
             tempString = "[Subject]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(0, 7) = "True" Then
+        If m_options(m_emailIndex, m_emailOption_receivedTime) = "True" Then
             tempString = "[ReceivedTime]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(0, 4) = "True" Then
+        If m_options(m_emailIndex, m_emailOption_senderName) = "True" Then
             tempString = "[SenderName]"
             myString = SmartAppendSortField(myString, tempString)
         End If
 
-        If m_options(0, 5) = "True" Then
+        If m_options(m_emailIndex, m_emailOption_importance) = "True" Then
             tempString = "[Importance]"
             myString = SmartAppendSortField(myString, tempString)
         End If
 
-        If m_options(0, 6) = "True" Then
+        If m_options(m_emailIndex, m_emailOption_sentTime) = "True" Then
             tempString = "[SentOn]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(0, 8) = "True" Then
+        If m_options(m_emailIndex, m_emailOption_recipientsName) = "True" Then
             tempString = "[To]"
             myString = SmartAppendSortField(myString, tempString)
         End If
-        If m_options(0, 2) = "True" Then
+        If m_options(m_emailIndex, m_emailOption_body) = "True" Then
             tempString = "[Body]"
             myString = SmartAppendSortField(myString, tempString)
         End If
@@ -199,36 +199,36 @@ Partial Public Class UC1
                 intLastLineNumber = 4
                 Dim sortString As String = ""
                 WriteToLog("EliminateDuplicates", "A) Items.Count: " & items.Count)
-                If indexType = 0 Then
+                If indexType = m_emailIndex Then
                     sortString = MakeEmailSortString()
                     lbl = lblFolderName1
                     prog = ProgressBar1
 
-                ElseIf indexType = 1 Then
+                ElseIf indexType = m_contactsIndex Then
                     sortString = MakeContactSortString()
                     lbl = lblFolderName2
                     prog = ProgressBar2
-                ElseIf indexType = 2 Then
+                ElseIf indexType = m_appointmentsIndex Then
                     sortString = MakeApptSortString()
                     lbl = lblFolderName3
                     prog = ProgressBar3
-                ElseIf indexType = 3 Then
+                ElseIf indexType = m_tasksIndex Then
                     sortString = MakeTaskSortString()
                     lbl = lblFolderName4
                     prog = ProgressBar4
-                ElseIf indexType = 4 Then
+                ElseIf indexType = m_notesIndex Then
                     sortString = MakeNoteSortString()
                     lbl = lblFolderName5
                     prog = ProgressBar5
-                ElseIf indexType = 5 Then
+                ElseIf indexType = m_journalsIndex Then
                     sortString = MakeJournalSortString()
                     lbl = lblFolderName6
                     prog = ProgressBar6
-                ElseIf indexType = 6 Then
+                ElseIf indexType = m_postsIndex Then
                     sortString = MakePostSortString()
                     lbl = lblFolderName7
                     prog = ProgressBar7
-                ElseIf indexType = 7 Then
+                ElseIf indexType = m_acrossIndex Then
                     sortString = MakeAcrossSortString()
                     lbl = lblFolderName8
                     prog = ProgressBar8
@@ -249,11 +249,11 @@ Partial Public Class UC1
                 ' Contacts always sort on these three fixed fields, whatever was chosen. At least
                 ' one contact option must still be ticked, or the empty-string check above has
                 ' already ended the run.
-                If indexType = 1 Then 'contacts only have one key field
+                If indexType = m_contactsIndex Then 'contacts only have one key field
                     sortString = "[FileAs], [CompanyName], [FullName]"
                     items.Sort(sortString)
                 Else
-                    If indexType = 0 Or indexType = 7 Then
+                    If indexType = m_emailIndex Or indexType = m_acrossIndex Then
                         ' ver 8.2 Find out what Outlook version users has
                         ' ver 12 can handle sortString emailOptions as is...
                         ' ver 11 is having a problem.
@@ -321,30 +321,30 @@ Partial Public Class UC1
 
                             imyResult = 0
 
-                            If indexType = 0 Or indexType = 7 Then 'email
-                                If indexType = 7 Then
+                            If indexType = m_emailIndex Or indexType = m_acrossIndex Then 'email
+                                If indexType = m_acrossIndex Then
                                     imyResult = EmailEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder, True)
                                 Else
                                     imyResult = EmailEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder, False)
                                 End If
-                            ElseIf indexType = 1 Then 'contact
+                            ElseIf indexType = m_contactsIndex Then 'contact
                                 imyResult = ContactEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                                 If imyResult = 0 Then
                                     If Not objPostAttach Is Nothing Then
                                         imyResult = ContactEliminateDuplicate(objPost, objPostAttach, bIsInDemo, moveToFolder)
                                     End If
                                 End If
-                            ElseIf indexType = 2 Then 'appt
+                            ElseIf indexType = m_appointmentsIndex Then 'appt
                                 imyResult = AppointmentEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
-                            ElseIf indexType = 3 Then 'task
+                            ElseIf indexType = m_tasksIndex Then 'task
                                 imyResult = TaskEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
-                            ElseIf indexType = 6 Then 'POST 
+                            ElseIf indexType = m_postsIndex Then 'POST 
                                 imyResult = PostEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder, False)
-                            ElseIf indexType = 5 Then 'JOURNAL 
+                            ElseIf indexType = m_journalsIndex Then 'JOURNAL 
                                 imyResult = JournalEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
-                            ElseIf indexType = 4 Then 'note
+                            ElseIf indexType = m_notesIndex Then 'note
                                 imyResult = NoteEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
-                            ElseIf indexType = 7 Then 'across
+                            ElseIf indexType = m_acrossIndex Then 'across
                                 imyResult = AcrossEliminateDuplicate(objPost, objPrev, bIsInDemo, moveToFolder)
                             End If
                             ' Report items are only written to the report. The comparison above

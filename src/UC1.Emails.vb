@@ -30,9 +30,9 @@ Partial Public Class UC1
         ' settings. Columns: 1 subject, 2 body, 3 attachment count, 4 sender, 5 importance, 6 sent
         ' time, 7 received time, 8 recipients.
         If acrossOptionsWanted Then
-            optionsToCheck = 7
+            optionsToCheck = m_acrossIndex
         Else
-            optionsToCheck = 0
+            optionsToCheck = m_emailIndex
         End If
 
         ' The error handler uses this value to decide how much item detail its message can
@@ -53,7 +53,7 @@ Partial Public Class UC1
         If hasValidClass Then 'yes, its a shade we can work with
 
             ' Option values match only the exact string "True"; any other text counts as off.
-            If m_options(optionsToCheck, 7) = "True" Then
+            If m_options(optionsToCheck, m_emailOption_receivedTime) = "True" Then
                 lastLineNumber = 102
                 timestampMessage = "Comparing messages: " & vbCrLf & "Received Time: " & duplicatedItem.ReceivedTime & " Subject: " & duplicatedItem.Subject & vbCrLf & "Received Time: " & item.ReceivedTime & " Subject: " & item.Subject
             Else
@@ -62,7 +62,7 @@ Partial Public Class UC1
             End If
 
             lastLineNumber = 106
-            If m_options(optionsToCheck, 1) = "True" Then
+            If m_options(optionsToCheck, m_emailOption_subject) = "True" Then
                 lastLineNumber = 108
                 If item.Subject <> duplicatedItem.Subject Then
                     duplicateFound = False
@@ -74,7 +74,7 @@ Partial Public Class UC1
             ' later checks.
             If duplicateFound Then
                 lastLineNumber = 11
-                If m_options(optionsToCheck, 7) = "True" Then
+                If m_options(optionsToCheck, m_emailOption_receivedTime) = "True" Then
                     lastLineNumber = 110
                     item1ReceivedTime = item.ReceivedTime
                     item2ReceivedTime = duplicatedItem.ReceivedTime
@@ -106,7 +106,7 @@ Partial Public Class UC1
 
             If duplicateFound Then
                 lastLineNumber = 16
-                If m_options(optionsToCheck, 4) = "True" Then
+                If m_options(optionsToCheck, m_emailOption_senderName) = "True" Then
                     If item.SenderName <> duplicatedItem.SenderName Then
                         WriteToLog("CompareEmail", timestampMessage)
                         WriteToLog("CompareEmail", "Sender names are different")
@@ -117,7 +117,7 @@ Partial Public Class UC1
 
             If duplicateFound Then
                 lastLineNumber = 18
-                If m_options(optionsToCheck, 5) = "True" Then
+                If m_options(optionsToCheck, m_emailOption_importance) = "True" Then
                     If item.Importance <> duplicatedItem.Importance Then
                         WriteToLog("CompareEmail", timestampMessage)
                         WriteToLog("CompareEmail", "Importance levels are different")
@@ -128,7 +128,7 @@ Partial Public Class UC1
 
             If duplicateFound Then
                 lastLineNumber = 20
-                If m_options(optionsToCheck, 6) = "True" Then
+                If m_options(optionsToCheck, m_emailOption_sentTime) = "True" Then
                     secondsDiff = Math.Abs(DateDiff(DateInterval.Second, CDate(item.SentOn), CDate(duplicatedItem.SentOn)))
                     If secondsDiff > m_compareWithinSeconds Then
                         WriteToLog("CompareEmail", timestampMessage)
@@ -140,7 +140,7 @@ Partial Public Class UC1
 
             If duplicateFound Then
                 lastLineNumber = 22
-                If m_options(optionsToCheck, 8) = "True" Then
+                If m_options(optionsToCheck, m_emailOption_recipientsName) = "True" Then
                     ' When either item is not a MailItem, the recipient check is skipped and the
                     ' items still count as matching.
                     If ((OutlookTypeName(duplicatedItem) = "MailItem") And (OutlookTypeName(item) = "MailItem")) Then  ' only mail item has this
@@ -156,7 +156,7 @@ Partial Public Class UC1
 
             If duplicateFound Then
                 lastLineNumber = 12
-                If m_options(optionsToCheck, 2) = "True" Then
+                If m_options(optionsToCheck, m_emailOption_body) = "True" Then
                     ' Bodies go through Strip before they are compared, so only the stripped text
                     ' has to match.
                     item1Body = Strip(item.body)
@@ -171,7 +171,7 @@ Partial Public Class UC1
 
             If duplicateFound Then
                 lastLineNumber = 14
-                If m_options(optionsToCheck, 3) = "True" Then
+                If m_options(optionsToCheck, m_emailOption_attachments) = "True" Then
                     If item.Attachments.Count <> duplicatedItem.Attachments.Count Then
                         WriteToLog("CompareEmail", timestampMessage)
                         WriteToLog("CompareEmail", "Attachment counts are different")

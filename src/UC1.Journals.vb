@@ -31,7 +31,7 @@ Partial Public Class UC1
         lineNumber = 12
         ' Row 5 of m_options holds the journal field switches. A field is compared only when its
         ' entry is exactly the string "True".
-        If m_options(5, 1) = "True" Then ' compare subject
+        If m_options(m_journalsIndex, m_journalOption_subject) = "True" Then ' compare subject
           If item.Subject <> duplicatedItem.Subject Then
             duplicate = False
             WriteToLog("CompareJournals", "Subjects are different")
@@ -41,7 +41,7 @@ Partial Public Class UC1
 
       If duplicate Then
         lineNumber = 26
-        If m_options(5, 2) = "True" Then ' compare body
+        If m_options(m_journalsIndex, m_journalOption_body) = "True" Then ' compare body
           lineNumber = 182
           body1 = item.body
           lineNumber = 184
@@ -63,7 +63,7 @@ Partial Public Class UC1
 
       If duplicate Then
         lineNumber = 30
-        If m_options(5, 3) = "True" Then ' compare attachments
+        If m_options(m_journalsIndex, m_journalOption_attachmentsCount) = "True" Then ' compare attachments
           ' Only the attachment counts are compared, not their contents.
           If item.Attachments.Count <> duplicatedItem.Attachments.Count Then
             duplicate = False
@@ -74,7 +74,7 @@ Partial Public Class UC1
 
       If duplicate Then
         lineNumber = 32
-        If m_options(5, 4) = "True" Then ' compare Categories
+        If m_options(m_journalsIndex, m_journalOption_categories) = "True" Then ' compare Categories
           If item.Categories <> duplicatedItem.Categories Then
             duplicate = False
             WriteToLog("CompareJournals", "Categories are different")
@@ -84,7 +84,7 @@ Partial Public Class UC1
 
       If duplicate Then
         lineNumber = 34
-        If m_options(5, 5) = "True" Then ' compare start
+        If m_options(m_journalsIndex, m_journalOption_start) = "True" Then ' compare start
           ' This is the absolute gap in seconds. For example, starts of 10:00:00 and 10:00:45 with
           ' a tolerance of 60 give 45, so they still match. A gap equal to the tolerance also
           ' matches.
@@ -98,7 +98,7 @@ Partial Public Class UC1
 
       If duplicate Then
         lineNumber = 36
-        If m_options(5, 6) = "True" Then ' compare end
+        If m_options(m_journalsIndex, m_journalOption_end) = "True" Then ' compare end
           numMinutes = Math.Abs(DateDiff(DateInterval.Second, CDate(item.End), CDate(duplicatedItem.End)))
           If (numMinutes > m_compareWithinSeconds) Then
             duplicate = False
@@ -109,7 +109,7 @@ Partial Public Class UC1
 
       If duplicate Then
         lineNumber = 38 ' compare ContactName
-        If m_options(5, 7) = "True" Then
+        If m_options(m_journalsIndex, m_journalOption_contactNames) = "True" Then
           If item.ContactNames <> duplicatedItem.ContactNames Then
             duplicate = False
             WriteToLog("CompareJournals", "Contact names are different")

@@ -33,7 +33,7 @@ Partial Public Class UC1
         txtCompareWithinSeconds.Text = m_compareWithinSeconds
 
         ' A fresh dictionary drops folders from any earlier load before the saved ones are added.
-        m_duplicatesFolderList(0) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_emailIndex) = New Dictionary(Of String, CFolder)
 
         ' The list shows folder names only. Its rows follow the saved index order 0 to FolderCount
         ' - 1, the same order in which the dictionary is filled.
@@ -58,7 +58,7 @@ Partial Public Class UC1
             ' The key joins entry id and store id with a colon, e.g. "A1:S9" for entry "A1" in
             ' store "S9". Dictionary.Add throws on a repeated key, so two saved entries with the
             ' same pair stop the whole load here.
-            m_duplicatesFolderList(0).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_emailIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName1.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -70,8 +70,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderStoreId", "")
-        m_moveToFolderList(0) = New Collection(Of CFolder)
-        m_moveToFolderList(0).Add(oCFolder)
+        m_moveToFolderList(m_emailIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_emailIndex).Add(oCFolder)
         oCFolder = Nothing
         ' The text box shows the same saved name as the folder object above. The ids are kept in
         ' m_moveToFolderList, not in the box.
@@ -97,42 +97,42 @@ Partial Public Class UC1
         ' as a checkbox state through Translate. The slot number ties a setting to its place in
         ' m_options, not the order of these reads.
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSubject", "True")
-        m_options(0, 1) = lOption
+        m_options(m_emailIndex, m_emailOption_subject) = lOption
         chkSubject.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeBody", "True")
-        m_options(0, 2) = lOption
+        m_options(m_emailIndex, m_emailOption_body) = lOption
         chkBody.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeAttachmentsCount", "True")
-        m_options(0, 3) = lOption
+        m_options(m_emailIndex, m_emailOption_attachments) = lOption
         chkAttachmentsCount.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSenderName", "True")
-        m_options(0, 4) = lOption
+        m_options(m_emailIndex, m_emailOption_senderName) = lOption
         chkSenderName.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeImportance", "True")
-        m_options(0, 5) = lOption
+        m_options(m_emailIndex, m_emailOption_importance) = lOption
         chkImportance.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeSentTime", "True")
-        m_options(0, 6) = lOption
+        m_options(m_emailIndex, m_emailOption_sentTime) = lOption
         chkSentTime.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeReceivedTime", "True")
-        m_options(0, 7) = lOption
+        m_options(m_emailIndex, m_emailOption_receivedTime) = lOption
         chkReceivedTime.CheckState = Translate(lOption)
 
         ' Recipients name is the only mail field off by default. These defaults decide which
         ' fields count for a match until a choice is saved.
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "IncludeRecipientsName", "False")
-        m_options(0, 8) = lOption
+        m_options(m_emailIndex, m_emailOption_recipientsName) = lOption
         chkRecipientsName.CheckState = Translate(lOption)
 
         '********************************************************************************
         'Duplicates Contacts
-        m_duplicatesFolderList(1) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_contactsIndex) = New Dictionary(Of String, CFolder)
 
         lstFolderName2.ColumnHeaders = False
         lstFolderName2.ExtendRightColumn = True
@@ -146,7 +146,7 @@ Partial Public Class UC1
             oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "FolderName" & x, "")
             oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "FolderEntryId" & x, "")
             oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "FolderStoreId" & x, "")
-            m_duplicatesFolderList(1).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_contactsIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName2.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -155,8 +155,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderStoreId", "")
-        m_moveToFolderList(1) = New Collection(Of CFolder)
-        m_moveToFolderList(1).Add(oCFolder)
+        m_moveToFolderList(m_contactsIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_contactsIndex).Add(oCFolder)
         oCFolder = Nothing
         txtMoveTo2.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderName", "")
 
@@ -170,58 +170,58 @@ Partial Public Class UC1
         ' Contact slots do not follow reading order. Last name uses slot 11 and file-as slot 12,
         ' after mobile phone in slot 10, so moving a read must keep its slot number.
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeFirstName", "True")
-        m_options(1, 1) = lOption
+        m_options(m_contactsIndex, m_contactOption_firstName) = lOption
         chkFirstName.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeLastName", "True")
-        m_options(1, 11) = lOption
+        m_options(m_contactsIndex, m_contactOption_lastName) = lOption
         chkLastName.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeCompanyName", "True")
-        m_options(1, 2) = lOption
+        m_options(m_contactsIndex, m_contactOption_companyName) = lOption
         chkCompanyName.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessAddress", "True")
-        m_options(1, 3) = lOption
+        m_options(m_contactsIndex, m_contactOption_businessAddr) = lOption
         chkBusinessAddress.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeHomeAddress", "True")
-        m_options(1, 4) = lOption
+        m_options(m_contactsIndex, m_contactOption_homeAddr) = lOption
         chkHomeAddress.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessTelephone", "True")
-        m_options(1, 5) = lOption
+        m_options(m_contactsIndex, m_contactOption_businessPhone) = lOption
         chkBusinessTelephone.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeBusinessFax", "True")
-        m_options(1, 6) = lOption
+        m_options(m_contactsIndex, m_contactOption_businessFax) = lOption
         chkBusinessFax.CheckState = Translate(lOption)
 
         ' From here on the contact fields default to off. A first run therefore matches contacts
         ' on first and last name, company, both addresses, business phone and business fax.
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeNotesArea", "False")
-        m_options(1, 7) = lOption
+        m_options(m_contactsIndex, m_contactOption_notesArea) = lOption
         chkNotesArea.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeEmailAddress", "False")
-        m_options(1, 8) = lOption
+        m_options(m_contactsIndex, m_contactOption_email) = lOption
         chkEmailAddress.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeHomePhone", "False")
-        m_options(1, 9) = lOption
+        m_options(m_contactsIndex, m_contactOption_homePhone) = lOption
         chkHomePhone.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeMobilePhone", "False")
-        m_options(1, 10) = lOption
+        m_options(m_contactsIndex, m_contactOption_mobilePhone) = lOption
         chkMobilePhone.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "IncludeFileAs", "False")
-        m_options(1, 12) = lOption
+        m_options(m_contactsIndex, m_contactOption_fileAs) = lOption
         chkFileAs.CheckState = Translate(lOption)
 
         '********************************************************************************
         'Duplicates Appointment
-        m_duplicatesFolderList(2) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_appointmentsIndex) = New Dictionary(Of String, CFolder)
 
         lstFolderName3.ColumnHeaders = False
         lstFolderName3.ExtendRightColumn = True
@@ -235,7 +235,7 @@ Partial Public Class UC1
             oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "FolderName" & x, "")
             oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "FolderEntryId" & x, "")
             oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "FolderStoreId" & x, "")
-            m_duplicatesFolderList(2).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_appointmentsIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName3.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -244,8 +244,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderStoreId", "")
-        m_moveToFolderList(2) = New Collection(Of CFolder)
-        m_moveToFolderList(2).Add(oCFolder)
+        m_moveToFolderList(m_appointmentsIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_appointmentsIndex).Add(oCFolder)
         oCFolder = Nothing
         txtMoveTo3.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderName", "")
 
@@ -257,40 +257,40 @@ Partial Public Class UC1
         End If
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeSubject", "True")
-        m_options(2, 1) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeSubject", "True")
+        m_options(m_appointmentsIndex, m_apptOption_subject) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeSubject", "True")
         chkAppointmentSubject.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeLocation", "True")
-        m_options(2, 2) = lOption
+        m_options(m_appointmentsIndex, m_apptOption_location) = lOption
         chkLocation.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeStart", "True")
-        m_options(2, 3) = lOption
+        m_options(m_appointmentsIndex, m_apptOption_start) = lOption
         chkStart.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeEnd", "True")
-        m_options(2, 4) = lOption
+        m_options(m_appointmentsIndex, m_apptOption_end) = lOption
         chkEnd.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeBody", "True")
-        m_options(2, 5) = lOption
+        m_options(m_appointmentsIndex, m_apptOption_body) = lOption
         chkAppointmentBody.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeCategories", "True")
-        m_options(2, 6) = lOption
+        m_options(m_appointmentsIndex, m_apptOption_categories) = lOption
         chkCategories.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeRecurrenceState", "True")
-        m_options(2, 7) = lOption
+        m_options(m_appointmentsIndex, m_apptOption_recurrenceState) = lOption
         chkRecurrenceState.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "IncludeRequiredAttendees", "True")
-        m_options(2, 8) = lOption
+        m_options(m_appointmentsIndex, m_apptOption_requiredAttendees) = lOption
         chkRequiredAttendees.CheckState = Translate(lOption)
 
         '********************************************************************************
         'Duplicates Tasks
-        m_duplicatesFolderList(3) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_tasksIndex) = New Dictionary(Of String, CFolder)
 
         lstFolderName4.ColumnHeaders = False
         lstFolderName4.ExtendRightColumn = True
@@ -304,7 +304,7 @@ Partial Public Class UC1
             oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "FolderName" & x, "")
             oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "FolderEntryId" & x, "")
             oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "FolderStoreId" & x, "")
-            m_duplicatesFolderList(3).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_tasksIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName4.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -313,8 +313,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderStoreId", "")
-        m_moveToFolderList(3) = New Collection(Of CFolder)
-        m_moveToFolderList(3).Add(oCFolder)
+        m_moveToFolderList(m_tasksIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_tasksIndex).Add(oCFolder)
         oCFolder = Nothing
         txtMoveTo4.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderName", "")
 
@@ -326,41 +326,41 @@ Partial Public Class UC1
         End If
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeSubject", "True")
-        m_options(3, 1) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeSubject", "True")
+        m_options(m_tasksIndex, m_taskOption_subject) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeSubject", "True")
         chkTaskSubject.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeDueDate", "True")
-        m_options(3, 2) = lOption
+        m_options(m_tasksIndex, m_taskOption_dueDate) = lOption
         chkTaskDueDate.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeStartDate", "True")
-        m_options(3, 3) = lOption
+        m_options(m_tasksIndex, m_taskOption_startDate) = lOption
         chkTaskStartDate.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeStatus", "True")
-        m_options(3, 4) = lOption
+        m_options(m_tasksIndex, m_taskOption_status) = lOption
         chkTaskStatus.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeImportance", "True")
-        m_options(3, 5) = lOption
+        m_options(m_tasksIndex, m_taskOption_importance) = lOption
         chkTaskImportance.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludePercentComplete", "True")
-        m_options(3, 6) = lOption
+        m_options(m_tasksIndex, m_taskOption_percentComplete) = lOption
         chkTaskPercentComplete.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeOwner", "True")
-        m_options(3, 7) = lOption
+        m_options(m_tasksIndex, m_taskOption_owner) = lOption
         chkTaskOwner.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "IncludeBody", "True")
-        m_options(3, 8) = lOption
+        m_options(m_tasksIndex, m_taskOption_body) = lOption
         chkTaskBody.CheckState = Translate(lOption)
 
 
         '********************************************************************************
         'Duplicates Notes
-        m_duplicatesFolderList(4) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_notesIndex) = New Dictionary(Of String, CFolder)
 
         lstFolderName5.ColumnHeaders = False
         lstFolderName5.ExtendRightColumn = True
@@ -374,7 +374,7 @@ Partial Public Class UC1
             oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "FolderName" & x, "")
             oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "FolderEntryId" & x, "")
             oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "FolderStoreId" & x, "")
-            m_duplicatesFolderList(4).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_notesIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName5.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -383,8 +383,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderStoreId", "")
-        m_moveToFolderList(4) = New Collection(Of CFolder)
-        m_moveToFolderList(4).Add(oCFolder)
+        m_moveToFolderList(m_notesIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_notesIndex).Add(oCFolder)
         oCFolder = Nothing
         txtMoveTo5.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderName", "")
 
@@ -396,20 +396,20 @@ Partial Public Class UC1
         End If
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeSubject", "True")
-        m_options(4, 1) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeSubject", "True")
+        m_options(m_notesIndex, m_noteOption_subject) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeSubject", "True")
         chkNoteSubject.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeColor", "True")
-        m_options(4, 2) = lOption
+        m_options(m_notesIndex, m_noteOption_color) = lOption
         chkNoteColor.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "IncludeBody", "True")
-        m_options(4, 3) = lOption
+        m_options(m_notesIndex, m_noteOption_body) = lOption
         chkNoteBody.CheckState = Translate(lOption)
 
         '********************************************************************************
         'Duplicate Journals
-        m_duplicatesFolderList(5) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_journalsIndex) = New Dictionary(Of String, CFolder)
 
         lstFolderName6.ColumnHeaders = False
         lstFolderName6.ExtendRightColumn = True
@@ -423,7 +423,7 @@ Partial Public Class UC1
             oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "FolderName" & x, "")
             oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "FolderEntryId" & x, "")
             oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "FolderStoreId" & x, "")
-            m_duplicatesFolderList(5).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_journalsIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName6.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -432,8 +432,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderStoreId", "")
-        m_moveToFolderList(5) = New Collection(Of CFolder)
-        m_moveToFolderList(5).Add(oCFolder)
+        m_moveToFolderList(m_journalsIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_journalsIndex).Add(oCFolder)
         oCFolder = Nothing
         txtMoveTo6.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderName", "")
 
@@ -445,36 +445,36 @@ Partial Public Class UC1
         End If
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeSubject", "True")
-        m_options(5, 1) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeSubject", "True")
+        m_options(m_journalsIndex, m_journalOption_subject) = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeSubject", "True")
         chkJournalSubject.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeBody", "True")
-        m_options(5, 2) = lOption
+        m_options(m_journalsIndex, m_journalOption_body) = lOption
         chkJournalBody.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeAttachmentsCount", "True")
-        m_options(5, 3) = lOption
+        m_options(m_journalsIndex, m_journalOption_attachmentsCount) = lOption
         chkJournalAttachmentsCount.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeCategories", "True")
-        m_options(5, 4) = lOption
+        m_options(m_journalsIndex, m_journalOption_categories) = lOption
         chkJournalCategories.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeStart", "True")
-        m_options(5, 5) = lOption
+        m_options(m_journalsIndex, m_journalOption_start) = lOption
         chkJournalStart.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeEnd", "True")
-        m_options(5, 6) = lOption
+        m_options(m_journalsIndex, m_journalOption_end) = lOption
         chkJournalEnd.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "IncludeContactNames", "True")
-        m_options(5, 7) = lOption
+        m_options(m_journalsIndex, m_journalOption_contactNames) = lOption
         chkJournalContactNames.CheckState = Translate(lOption)
 
         '********************************************************************************
         'Duplicates Posts
-        m_duplicatesFolderList(6) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_postsIndex) = New Dictionary(Of String, CFolder)
 
         lstFolderName7.ColumnHeaders = False
         lstFolderName7.ExtendRightColumn = True
@@ -488,7 +488,7 @@ Partial Public Class UC1
             oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "FolderName" & x, "")
             oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "FolderEntryId" & x, "")
             oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "FolderStoreId" & x, "")
-            m_duplicatesFolderList(6).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_postsIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName7.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -497,8 +497,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderStoreId", "")
-        m_moveToFolderList(6) = New Collection(Of CFolder)
-        m_moveToFolderList(6).Add(oCFolder)
+        m_moveToFolderList(m_postsIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_postsIndex).Add(oCFolder)
         oCFolder = Nothing
         txtMoveTo7.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderName", "")
 
@@ -512,37 +512,37 @@ Partial Public Class UC1
         End If
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSubject", "True")
-        m_options(6, 1) = lOption
+        m_options(m_postsIndex, m_postOption_subject) = lOption
         chkPostSubject.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeBody", "True")
-        m_options(6, 2) = lOption
+        m_options(m_postsIndex, m_postOption_body) = lOption
         chkPostBody.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeAttachmentsCount", "True")
-        m_options(6, 3) = lOption
+        m_options(m_postsIndex, m_postOption_attachmentsCount) = lOption
         chkPostAttachmentsCount.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSenderName", "True")
-        m_options(6, 4) = lOption
+        m_options(m_postsIndex, m_postOption_senderName) = lOption
         chkPostSenderName.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeImportance", "True")
-        m_options(6, 5) = lOption
+        m_options(m_postsIndex, m_postOption_importance) = lOption
         chkPostImportance.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeSentTime", "True")
-        m_options(6, 6) = lOption
+        m_options(m_postsIndex, m_postOption_sentTime) = lOption
         chkPostSentTime.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "IncludeReceivedTime", "True")
-        m_options(6, 7) = lOption
+        m_options(m_postsIndex, m_postOption_receivedTime) = lOption
         chkPostReceivedTime.CheckState = Translate(lOption)
 
         '********************************************************************************
         'Duplicates Across
 
-        m_duplicatesFolderList(7) = New Dictionary(Of String, CFolder)
+        m_duplicatesFolderList(m_acrossIndex) = New Dictionary(Of String, CFolder)
 
         lstFolderName8.ColumnHeaders = False
         lstFolderName8.ExtendRightColumn = True
@@ -557,7 +557,7 @@ Partial Public Class UC1
             oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "FolderName" & x, "")
             oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "FolderEntryId" & x, "")
             oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "FolderStoreId" & x, "")
-            m_duplicatesFolderList(7).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
+            m_duplicatesFolderList(m_acrossIndex).Add(oCFolder.EntryId & ":" & oCFolder.StoreId, oCFolder)
             lstFolderName8.AddItem(oCFolder.Name)
             oCFolder = Nothing
         Next
@@ -591,8 +591,8 @@ Partial Public Class UC1
         oCFolder.Name = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderName", "")
         oCFolder.EntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderEntryId", "")
         oCFolder.StoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderStoreId", "")
-        m_moveToFolderList(7) = New Collection(Of CFolder)
-        m_moveToFolderList(7).Add(oCFolder)
+        m_moveToFolderList(m_acrossIndex) = New Collection(Of CFolder)
+        m_moveToFolderList(m_acrossIndex).Add(oCFolder)
         oCFolder = Nothing
         txtMoveTo8.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderName", "")
 
@@ -606,43 +606,43 @@ Partial Public Class UC1
         End If
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSubject", "True")
-        m_options(7, 1) = lOption
+        m_options(m_acrossIndex, m_acrossOption_subject) = lOption
         chkAcrossSubject.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeBody", "True")
-        m_options(7, 2) = lOption
+        m_options(m_acrossIndex, m_acrossOption_body) = lOption
         chkAcrossBody.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeAttachmentsCount", "True")
-        m_options(7, 3) = lOption
+        m_options(m_acrossIndex, m_acrossOption_attachmentsCount) = lOption
         chkAcrossAttachmentsCount.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSenderName", "True")
-        m_options(7, 4) = lOption
+        m_options(m_acrossIndex, m_acrossOption_senderName) = lOption
         chkAcrossSenderName.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeImportance", "True")
-        m_options(7, 5) = lOption
+        m_options(m_acrossIndex, m_acrossOption_importance) = lOption
         chkAcrossImportance.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeSentTime", "True")
-        m_options(7, 6) = lOption
+        m_options(m_acrossIndex, m_acrossOption_sentTime) = lOption
         chkAcrossSentTime.CheckState = Translate(lOption)
 
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeReceivedTime", "True")
-        m_options(7, 7) = lOption
+        m_options(m_acrossIndex, m_acrossOption_receivedTime) = lOption
         chkAcrossReceivedTime.CheckState = Translate(lOption)
 
         ' As in the mail section, recipients name is the only across field off by default.
         lOption = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "IncludeRecipientsName", "False")
-        m_options(7, 8) = lOption
+        m_options(m_acrossIndex, m_acrossOption_recipientsName) = lOption
         chkAcrossRecipientsName.CheckState = Translate(lOption)
 
         ' Opens the first visible tab among pages 0 to 7, so a hidden item type is never the start
         ' page. If none is visible, the current selection stays. A page index that does not exist
         ' raises an error into the handler.
         Dim iTab As Int16
-        For iTab = 0 To 7
+        For iTab = m_emailIndex To m_acrossIndex
             If vsIndexTab1.TabPages(iTab).Visible = True Then
                 vsIndexTab1.SelectedIndex = iTab
                 Exit For

@@ -55,9 +55,9 @@ ErrHandler:
         If chkSubject.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 1) = "True"
+            m_options(m_emailIndex, m_emailOption_subject) = "True"
         Else
-            m_options(0, 1) = "False"
+            m_options(m_emailIndex, m_emailOption_subject) = "False"
         End If
 
         SetDirty()
@@ -67,9 +67,9 @@ ErrHandler:
         If chkBody.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 2) = "True"
+            m_options(m_emailIndex, m_emailOption_body) = "True"
         Else
-            m_options(0, 2) = "False"
+            m_options(m_emailIndex, m_emailOption_body) = "False"
         End If
 
         SetDirty()
@@ -79,9 +79,9 @@ ErrHandler:
         If chkAttachmentsCount.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 3) = "True"
+            m_options(m_emailIndex, m_emailOption_attachments) = "True"
         Else
-            m_options(0, 3) = "False"
+            m_options(m_emailIndex, m_emailOption_attachments) = "False"
         End If
 
         SetDirty()
@@ -91,9 +91,9 @@ ErrHandler:
         If chkSenderName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 4) = "True"
+            m_options(m_emailIndex, m_emailOption_senderName) = "True"
         Else
-            m_options(0, 4) = "False"
+            m_options(m_emailIndex, m_emailOption_senderName) = "False"
         End If
 
         SetDirty()
@@ -103,9 +103,9 @@ ErrHandler:
         If chkImportance.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 5) = "True"
+            m_options(m_emailIndex, m_emailOption_importance) = "True"
         Else
-            m_options(0, 5) = "False"
+            m_options(m_emailIndex, m_emailOption_importance) = "False"
         End If
 
         SetDirty()
@@ -115,9 +115,9 @@ ErrHandler:
         If chkSentTime.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 6) = "True"
+            m_options(m_emailIndex, m_emailOption_sentTime) = "True"
         Else
-            m_options(0, 6) = "False"
+            m_options(m_emailIndex, m_emailOption_sentTime) = "False"
         End If
 
         SetDirty()
@@ -127,9 +127,9 @@ ErrHandler:
         If chkReceivedTime.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 7) = "True"
+            m_options(m_emailIndex, m_emailOption_receivedTime) = "True"
         Else
-            m_options(0, 7) = "False"
+            m_options(m_emailIndex, m_emailOption_receivedTime) = "False"
         End If
 
         SetDirty()
@@ -139,9 +139,9 @@ ErrHandler:
         If chkRecipientsName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(0, 8) = "True"
+            m_options(m_emailIndex, m_emailOption_recipientsName) = "True"
         Else
-            m_options(0, 8) = "False"
+            m_options(m_emailIndex, m_emailOption_recipientsName) = "False"
         End If
 
         SetDirty()
@@ -154,9 +154,9 @@ ErrHandler:
         If chkFirstName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 1) = "True"
+            m_options(m_contactsIndex, m_contactOption_firstName) = "True"
         Else
-            m_options(1, 1) = "False"
+            m_options(m_contactsIndex, m_contactOption_firstName) = "False"
         End If
 
         SetDirty()
@@ -166,9 +166,9 @@ ErrHandler:
         If chkCompanyName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 2) = "True"
+            m_options(m_contactsIndex, m_contactOption_companyName) = "True"
         Else
-            m_options(1, 2) = "False"
+            m_options(m_contactsIndex, m_contactOption_companyName) = "False"
         End If
 
         SetDirty()
@@ -178,9 +178,9 @@ ErrHandler:
         If chkBusinessAddress.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 3) = "True"
+            m_options(m_contactsIndex, m_contactOption_businessAddr) = "True"
         Else
-            m_options(1, 3) = "False"
+            m_options(m_contactsIndex, m_contactOption_businessAddr) = "False"
         End If
 
         SetDirty()
@@ -190,9 +190,9 @@ ErrHandler:
         If chkHomeAddress.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 4) = "True"
+            m_options(m_contactsIndex, m_contactOption_homeAddr) = "True"
         Else
-            m_options(1, 4) = "False"
+            m_options(m_contactsIndex, m_contactOption_homeAddr) = "False"
         End If
 
         SetDirty()
@@ -202,9 +202,9 @@ ErrHandler:
         If chkBusinessTelephone.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 5) = "True"
+            m_options(m_contactsIndex, m_contactOption_businessPhone) = "True"
         Else
-            m_options(1, 5) = "False"
+            m_options(m_contactsIndex, m_contactOption_businessPhone) = "False"
         End If
 
         SetDirty()
@@ -214,9 +214,9 @@ ErrHandler:
         If chkBusinessFax.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 6) = "True"
+            m_options(m_contactsIndex, m_contactOption_businessFax) = "True"
         Else
-            m_options(1, 6) = "False"
+            m_options(m_contactsIndex, m_contactOption_businessFax) = "False"
         End If
 
         SetDirty()
@@ -226,9 +226,9 @@ ErrHandler:
         If chkNotesArea.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 7) = "True"
+            m_options(m_contactsIndex, m_contactOption_notesArea) = "True"
         Else
-            m_options(1, 7) = "False"
+            m_options(m_contactsIndex, m_contactOption_notesArea) = "False"
         End If
 
         SetDirty()
@@ -238,9 +238,9 @@ ErrHandler:
         If chkEmailAddress.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 8) = "True"
+            m_options(m_contactsIndex, m_contactOption_email) = "True"
         Else
-            m_options(1, 8) = "False"
+            m_options(m_contactsIndex, m_contactOption_email) = "False"
         End If
 
         SetDirty()
@@ -250,9 +250,9 @@ ErrHandler:
         If chkHomePhone.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 9) = "True"
+            m_options(m_contactsIndex, m_contactOption_homePhone) = "True"
         Else
-            m_options(1, 9) = "False"
+            m_options(m_contactsIndex, m_contactOption_homePhone) = "False"
         End If
 
         SetDirty()
@@ -262,9 +262,9 @@ ErrHandler:
         If chkMobilePhone.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 10) = "True"
+            m_options(m_contactsIndex, m_contactOption_mobilePhone) = "True"
         Else
-            m_options(1, 10) = "False"
+            m_options(m_contactsIndex, m_contactOption_mobilePhone) = "False"
         End If
 
         SetDirty()
@@ -274,9 +274,9 @@ ErrHandler:
         If chkLastName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 11) = "True"
+            m_options(m_contactsIndex, m_contactOption_lastName) = "True"
         Else
-            m_options(1, 11) = "False"
+            m_options(m_contactsIndex, m_contactOption_lastName) = "False"
         End If
 
         SetDirty()
@@ -286,9 +286,9 @@ ErrHandler:
         If chkFileAs.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(1, 12) = "True"
+            m_options(m_contactsIndex, m_contactOption_fileAs) = "True"
         Else
-            m_options(1, 12) = "False"
+            m_options(m_contactsIndex, m_contactOption_fileAs) = "False"
         End If
 
         SetDirty()
@@ -301,9 +301,9 @@ ErrHandler:
         If chkAppointmentSubject.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 1) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_subject) = "True"
         Else
-            m_options(2, 1) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_subject) = "False"
         End If
 
         SetDirty()
@@ -313,9 +313,9 @@ ErrHandler:
         If chkLocation.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 2) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_location) = "True"
         Else
-            m_options(2, 2) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_location) = "False"
         End If
 
         SetDirty()
@@ -325,9 +325,9 @@ ErrHandler:
         If chkStart.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 3) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_start) = "True"
         Else
-            m_options(2, 3) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_start) = "False"
         End If
 
         SetDirty()
@@ -337,9 +337,9 @@ ErrHandler:
         If chkEnd.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 4) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_end) = "True"
         Else
-            m_options(2, 4) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_end) = "False"
         End If
 
         SetDirty()
@@ -349,9 +349,9 @@ ErrHandler:
         If chkAppointmentBody.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 5) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_body) = "True"
         Else
-            m_options(2, 5) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_body) = "False"
         End If
 
         SetDirty()
@@ -361,9 +361,9 @@ ErrHandler:
         If chkCategories.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 6) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_categories) = "True"
         Else
-            m_options(2, 6) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_categories) = "False"
         End If
 
         SetDirty()
@@ -373,9 +373,9 @@ ErrHandler:
         If chkRecurrenceState.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 7) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_recurrenceState) = "True"
         Else
-            m_options(2, 7) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_recurrenceState) = "False"
         End If
 
         SetDirty()
@@ -385,9 +385,9 @@ ErrHandler:
         If chkRequiredAttendees.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(2, 8) = "True"
+            m_options(m_appointmentsIndex, m_apptOption_requiredAttendees) = "True"
         Else
-            m_options(2, 8) = "False"
+            m_options(m_appointmentsIndex, m_apptOption_requiredAttendees) = "False"
         End If
 
         SetDirty()
@@ -400,9 +400,9 @@ ErrHandler:
         If chkTaskSubject.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 1) = "True"
+            m_options(m_tasksIndex, m_taskOption_subject) = "True"
         Else
-            m_options(3, 1) = "False"
+            m_options(m_tasksIndex, m_taskOption_subject) = "False"
         End If
 
         SetDirty()
@@ -412,9 +412,9 @@ ErrHandler:
         If chkTaskDueDate.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 2) = "True"
+            m_options(m_tasksIndex, m_taskOption_dueDate) = "True"
         Else
-            m_options(3, 2) = "False"
+            m_options(m_tasksIndex, m_taskOption_dueDate) = "False"
         End If
 
         SetDirty()
@@ -424,9 +424,9 @@ ErrHandler:
         If chkTaskStartDate.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 3) = "True"
+            m_options(m_tasksIndex, m_taskOption_startDate) = "True"
         Else
-            m_options(3, 3) = "False"
+            m_options(m_tasksIndex, m_taskOption_startDate) = "False"
         End If
 
         SetDirty()
@@ -436,9 +436,9 @@ ErrHandler:
         If chkTaskStatus.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 4) = "True"
+            m_options(m_tasksIndex, m_taskOption_status) = "True"
         Else
-            m_options(3, 4) = "False"
+            m_options(m_tasksIndex, m_taskOption_status) = "False"
         End If
 
         SetDirty()
@@ -448,9 +448,9 @@ ErrHandler:
         If chkTaskImportance.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 5) = "True"
+            m_options(m_tasksIndex, m_taskOption_importance) = "True"
         Else
-            m_options(3, 5) = "False"
+            m_options(m_tasksIndex, m_taskOption_importance) = "False"
         End If
 
         SetDirty()
@@ -460,9 +460,9 @@ ErrHandler:
         If chkTaskPercentComplete.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 6) = "True"
+            m_options(m_tasksIndex, m_taskOption_percentComplete) = "True"
         Else
-            m_options(3, 6) = "False"
+            m_options(m_tasksIndex, m_taskOption_percentComplete) = "False"
         End If
 
         SetDirty()
@@ -472,9 +472,9 @@ ErrHandler:
         If chkTaskOwner.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 7) = "True"
+            m_options(m_tasksIndex, m_taskOption_owner) = "True"
         Else
-            m_options(3, 7) = "False"
+            m_options(m_tasksIndex, m_taskOption_owner) = "False"
         End If
 
         SetDirty()
@@ -484,9 +484,9 @@ ErrHandler:
         If chkTaskBody.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(3, 8) = "True"
+            m_options(m_tasksIndex, m_taskOption_body) = "True"
         Else
-            m_options(3, 8) = "False"
+            m_options(m_tasksIndex, m_taskOption_body) = "False"
         End If
 
         SetDirty()
@@ -500,9 +500,9 @@ ErrHandler:
         If chkNoteSubject.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(4, 1) = "True"
+            m_options(m_notesIndex, m_noteOption_subject) = "True"
         Else
-            m_options(4, 1) = "False"
+            m_options(m_notesIndex, m_noteOption_subject) = "False"
         End If
 
         SetDirty()
@@ -515,9 +515,9 @@ ErrHandler:
         If chkNoteBody.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(4, 3) = "True"
+            m_options(m_notesIndex, m_noteOption_body) = "True"
         Else
-            m_options(4, 3) = "False"
+            m_options(m_notesIndex, m_noteOption_body) = "False"
         End If
 
         SetDirty()
@@ -531,9 +531,9 @@ ErrHandler:
         If chkNoteColor.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(4, 2) = "True"
+            m_options(m_notesIndex, m_noteOption_color) = "True"
         Else
-            m_options(4, 2) = "False"
+            m_options(m_notesIndex, m_noteOption_color) = "False"
         End If
 
         SetDirty()
@@ -546,9 +546,9 @@ ErrHandler:
         If chkJournalSubject.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(5, 1) = "True"
+            m_options(m_journalsIndex, m_journalOption_subject) = "True"
         Else
-            m_options(5, 1) = "False"
+            m_options(m_journalsIndex, m_journalOption_subject) = "False"
         End If
 
         SetDirty()
@@ -558,9 +558,9 @@ ErrHandler:
         If chkJournalBody.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(5, 2) = "True"
+            m_options(m_journalsIndex, m_journalOption_body) = "True"
         Else
-            m_options(5, 2) = "False"
+            m_options(m_journalsIndex, m_journalOption_body) = "False"
         End If
 
         SetDirty()
@@ -570,9 +570,9 @@ ErrHandler:
         If chkJournalAttachmentsCount.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(5, 3) = "True"
+            m_options(m_journalsIndex, m_journalOption_attachmentsCount) = "True"
         Else
-            m_options(5, 3) = "False"
+            m_options(m_journalsIndex, m_journalOption_attachmentsCount) = "False"
         End If
 
         SetDirty()
@@ -582,9 +582,9 @@ ErrHandler:
         If chkJournalCategories.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(5, 4) = "True"
+            m_options(m_journalsIndex, m_journalOption_categories) = "True"
         Else
-            m_options(5, 4) = "False"
+            m_options(m_journalsIndex, m_journalOption_categories) = "False"
         End If
 
         SetDirty()
@@ -594,9 +594,9 @@ ErrHandler:
         If chkJournalStart.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(5, 5) = "True"
+            m_options(m_journalsIndex, m_journalOption_start) = "True"
         Else
-            m_options(5, 5) = "False"
+            m_options(m_journalsIndex, m_journalOption_start) = "False"
         End If
 
         SetDirty()
@@ -606,9 +606,9 @@ ErrHandler:
         If chkJournalEnd.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(5, 6) = "True"
+            m_options(m_journalsIndex, m_journalOption_end) = "True"
         Else
-            m_options(5, 6) = "False"
+            m_options(m_journalsIndex, m_journalOption_end) = "False"
         End If
 
         SetDirty()
@@ -618,9 +618,9 @@ ErrHandler:
         If chkJournalContactNames.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(5, 7) = "True"
+            m_options(m_journalsIndex, m_journalOption_contactNames) = "True"
         Else
-            m_options(5, 7) = "False"
+            m_options(m_journalsIndex, m_journalOption_contactNames) = "False"
         End If
 
         SetDirty()
@@ -634,9 +634,9 @@ ErrHandler:
         If chkPostSubject.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(6, 1) = "True"
+            m_options(m_postsIndex, m_postOption_subject) = "True"
         Else
-            m_options(6, 1) = "False"
+            m_options(m_postsIndex, m_postOption_subject) = "False"
         End If
 
         SetDirty()
@@ -646,9 +646,9 @@ ErrHandler:
         If chkPostBody.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(6, 2) = "True"
+            m_options(m_postsIndex, m_postOption_body) = "True"
         Else
-            m_options(6, 2) = "False"
+            m_options(m_postsIndex, m_postOption_body) = "False"
         End If
 
         SetDirty()
@@ -658,9 +658,9 @@ ErrHandler:
         If chkPostAttachmentsCount.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(6, 3) = "True"
+            m_options(m_postsIndex, m_postOption_attachmentsCount) = "True"
         Else
-            m_options(6, 3) = "False"
+            m_options(m_postsIndex, m_postOption_attachmentsCount) = "False"
         End If
 
         SetDirty()
@@ -670,9 +670,9 @@ ErrHandler:
         If chkPostSenderName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(6, 4) = "True"
+            m_options(m_postsIndex, m_postOption_senderName) = "True"
         Else
-            m_options(6, 4) = "False"
+            m_options(m_postsIndex, m_postOption_senderName) = "False"
         End If
 
         SetDirty()
@@ -682,9 +682,9 @@ ErrHandler:
         If chkPostImportance.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(6, 5) = "True"
+            m_options(m_postsIndex, m_postOption_importance) = "True"
         Else
-            m_options(6, 5) = "False"
+            m_options(m_postsIndex, m_postOption_importance) = "False"
         End If
 
         SetDirty()
@@ -694,9 +694,9 @@ ErrHandler:
         If chkPostSentTime.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(6, 6) = "True"
+            m_options(m_postsIndex, m_postOption_sentTime) = "True"
         Else
-            m_options(6, 6) = "False"
+            m_options(m_postsIndex, m_postOption_sentTime) = "False"
         End If
 
         SetDirty()
@@ -706,9 +706,9 @@ ErrHandler:
         If chkPostReceivedTime.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(6, 7) = "True"
+            m_options(m_postsIndex, m_postOption_receivedTime) = "True"
         Else
-            m_options(6, 7) = "False"
+            m_options(m_postsIndex, m_postOption_receivedTime) = "False"
         End If
 
         SetDirty()
@@ -722,9 +722,9 @@ ErrHandler:
         If chkAcrossSubject.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 1) = "True"
+            m_options(m_acrossIndex, m_acrossOption_subject) = "True"
         Else
-            m_options(7, 1) = "False"
+            m_options(m_acrossIndex, m_acrossOption_subject) = "False"
         End If
 
         SetDirty()
@@ -734,9 +734,9 @@ ErrHandler:
         If chkAcrossBody.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 2) = "True"
+            m_options(m_acrossIndex, m_acrossOption_body) = "True"
         Else
-            m_options(7, 2) = "False"
+            m_options(m_acrossIndex, m_acrossOption_body) = "False"
         End If
 
         SetDirty()
@@ -746,9 +746,9 @@ ErrHandler:
         If chkAcrossAttachmentsCount.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 3) = "True"
+            m_options(m_acrossIndex, m_acrossOption_attachmentsCount) = "True"
         Else
-            m_options(7, 3) = "False"
+            m_options(m_acrossIndex, m_acrossOption_attachmentsCount) = "False"
         End If
 
         SetDirty()
@@ -758,9 +758,9 @@ ErrHandler:
         If chkAcrossSenderName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 4) = "True"
+            m_options(m_acrossIndex, m_acrossOption_senderName) = "True"
         Else
-            m_options(7, 4) = "False"
+            m_options(m_acrossIndex, m_acrossOption_senderName) = "False"
         End If
 
         SetDirty()
@@ -770,9 +770,9 @@ ErrHandler:
         If chkAcrossImportance.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 5) = "True"
+            m_options(m_acrossIndex, m_acrossOption_importance) = "True"
         Else
-            m_options(7, 5) = "False"
+            m_options(m_acrossIndex, m_acrossOption_importance) = "False"
         End If
 
         SetDirty()
@@ -782,9 +782,9 @@ ErrHandler:
         If chkAcrossSentTime.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 6) = "True"
+            m_options(m_acrossIndex, m_acrossOption_sentTime) = "True"
         Else
-            m_options(7, 6) = "False"
+            m_options(m_acrossIndex, m_acrossOption_sentTime) = "False"
         End If
 
         SetDirty()
@@ -794,9 +794,9 @@ ErrHandler:
         If chkAcrossReceivedTime.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 7) = "True"
+            m_options(m_acrossIndex, m_acrossOption_receivedTime) = "True"
         Else
-            m_options(7, 7) = "False"
+            m_options(m_acrossIndex, m_acrossOption_receivedTime) = "False"
         End If
 
         SetDirty()
@@ -806,9 +806,9 @@ ErrHandler:
         If chkAcrossRecipientsName.CheckState Then
             'Default setting for avoid visual basic design editor error
             'If me is not in static blknk
-            m_options(7, 8) = "True"
+            m_options(m_acrossIndex, m_acrossOption_recipientsName) = "True"
         Else
-            m_options(7, 8) = "False"
+            m_options(m_acrossIndex, m_acrossOption_recipientsName) = "False"
         End If
 
         SetDirty()
@@ -941,22 +941,22 @@ ErrHandler:
     ''' </summary>
     Private Sub UserControl_Terminate()
         m_helpTexts = Nothing
-        m_duplicatesFolderList(0) = Nothing
-        m_duplicatesFolderList(1) = Nothing
-        m_duplicatesFolderList(2) = Nothing
-        m_duplicatesFolderList(3) = Nothing
-        m_duplicatesFolderList(4) = Nothing
-        m_duplicatesFolderList(5) = Nothing
-        m_duplicatesFolderList(6) = Nothing
-        m_duplicatesFolderList(7) = Nothing
-        m_moveToFolderList(0) = Nothing
-        m_moveToFolderList(1) = Nothing
-        m_moveToFolderList(2) = Nothing
-        m_moveToFolderList(3) = Nothing
-        m_moveToFolderList(4) = Nothing
-        m_moveToFolderList(5) = Nothing
-        m_moveToFolderList(6) = Nothing
-        m_moveToFolderList(7) = Nothing
+        m_duplicatesFolderList(m_emailIndex) = Nothing
+        m_duplicatesFolderList(m_contactsIndex) = Nothing
+        m_duplicatesFolderList(m_appointmentsIndex) = Nothing
+        m_duplicatesFolderList(m_tasksIndex) = Nothing
+        m_duplicatesFolderList(m_notesIndex) = Nothing
+        m_duplicatesFolderList(m_journalsIndex) = Nothing
+        m_duplicatesFolderList(m_postsIndex) = Nothing
+        m_duplicatesFolderList(m_acrossIndex) = Nothing
+        m_moveToFolderList(m_emailIndex) = Nothing
+        m_moveToFolderList(m_contactsIndex) = Nothing
+        m_moveToFolderList(m_appointmentsIndex) = Nothing
+        m_moveToFolderList(m_tasksIndex) = Nothing
+        m_moveToFolderList(m_notesIndex) = Nothing
+        m_moveToFolderList(m_journalsIndex) = Nothing
+        m_moveToFolderList(m_postsIndex) = Nothing
+        m_moveToFolderList(m_acrossIndex) = Nothing
         m_duplicatesAcrossFolderList = Nothing
         m_host = Nothing
     End Sub

@@ -33,9 +33,9 @@ Partial Public Class UC1
     If acrossOptionsWanted Then
       ' Row 7 holds the settings for the across comparison and row 6 the normal ones. Columns 1 to
       ' 7 are subject, body, attachment count, sender, importance, sent time and received time.
-      optionsRow = 7
+      optionsRow = m_acrossIndex
     Else
-      optionsRow = 6
+      optionsRow = m_postsIndex
     End If
 
     ' lastLine records progress for the error handler. From 10 on, the message adds the subject,
@@ -58,7 +58,7 @@ Partial Public Class UC1
 
       ' The log header shows sent times when sent-time comparison is on, and received times
       ' otherwise.
-      If m_options(optionsRow, 6) = "True" Then
+      If m_options(optionsRow, m_postOption_sentTime) = "True" Then
         lastLine = 12
         comparison = "Comparing messages: " & vbCrLf & "Sent Time: " & duplicatedItem.SentOn & " Subject: " & duplicatedItem.Subject & vbCrLf & _
                 "Sent Time: " & item.SentOn & " Subject: " & item.Subject
@@ -71,7 +71,7 @@ Partial Public Class UC1
       'subject
       lastLine = 16
       ' A subject mismatch is not logged, unlike the other criteria.
-      If m_options(optionsRow, 1) = "True" Then
+      If m_options(optionsRow, m_postOption_subject) = "True" Then
         If item.Subject <> duplicatedItem.Subject Then
           same = False
         End If
@@ -80,7 +80,7 @@ Partial Public Class UC1
       'receive times
       If same Then
         lastLine = 18
-        If m_options(optionsRow, 7) = "True" Then
+        If m_options(optionsRow, m_postOption_receivedTime) = "True" Then
           ' The tolerance is inclusive and order-independent: received at 10:00:00 and 10:00:45
           ' gives 45, which still matches when m_compareWithinSeconds is 45.
           timeDiff = System.Math.Abs(DateDiff(DateInterval.Second, CDate(item.ReceivedTime), CDate(duplicatedItem.ReceivedTime)))
@@ -97,7 +97,7 @@ Partial Public Class UC1
       'sender name
       If same Then
         lastLine = 20
-        If m_options(optionsRow, 4) = "True" Then
+        If m_options(optionsRow, m_postOption_senderName) = "True" Then
           If item.SenderName <> duplicatedItem.SenderName Then
             log = "ComparePost"
             WriteToLog(log, comparison)
@@ -111,7 +111,7 @@ Partial Public Class UC1
       'importance
       If same Then
         lastLine = 22
-        If m_options(optionsRow, 5) = "True" Then
+        If m_options(optionsRow, m_postOption_importance) = "True" Then
           If item.Importance <> duplicatedItem.Importance Then
             log = "ComparePost"
             WriteToLog(log, comparison)
@@ -125,7 +125,7 @@ Partial Public Class UC1
      'sent times
       If same Then
         lastLine = 24
-        If m_options(optionsRow, 6) = "True" Then
+        If m_options(optionsRow, m_postOption_sentTime) = "True" Then
           timeDiff = System.Math.Abs(DateDiff(DateInterval.Second, CDate(item.SentOn), CDate(duplicatedItem.SentOn)))
           If timeDiff > m_compareWithinSeconds Then
             log = "ComparePost"
@@ -140,7 +140,7 @@ Partial Public Class UC1
       'body
       If same Then
         lastLine = 28
-        If m_options(optionsRow, 2) = "True" Then
+        If m_options(optionsRow, m_postOption_body) = "True" Then
           ' Both bodies go through Strip before comparing, so raw bodies that differ can still
           ' match.
           body = Strip(item.body)
@@ -158,7 +158,7 @@ Partial Public Class UC1
       'attachment count
       If same Then
         lastLine = 30
-        If m_options(optionsRow, 3) = "True" Then
+        If m_options(optionsRow, m_postOption_attachmentsCount) = "True" Then
           If item.Attachments.Count <> duplicatedItem.Attachments.Count Then
             log = "ComparePost"
             WriteToLog(log, comparison)

@@ -60,7 +60,7 @@ Partial Public Class UC1
             If match Then
                 lastLineNo = 12
                 ' Subject and due date need an exact match; only the start date gets a tolerance.
-                If m_options(3, 1) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_subject) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Subject <> duplicatedItem.Subject Then
@@ -75,7 +75,7 @@ Partial Public Class UC1
 
             If match Then
                 lastLineNo = 14
-                If m_options(3, 2) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_dueDate) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.DueDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.DueDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.DueDate <> duplicatedItem.DueDate Then
@@ -89,7 +89,7 @@ Partial Public Class UC1
 
             If match Then
                 lastLineNo = 16
-                If m_options(3, 3) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_startDate) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.StartDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.StartDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.StartDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -109,7 +109,7 @@ Partial Public Class UC1
 
             If match Then
                 lastLineNo = 18
-                If m_options(3, 4) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_status) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Status. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Status. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Status <> duplicatedItem.Status Then
@@ -124,7 +124,7 @@ Partial Public Class UC1
 
             If match Then
                 lastLineNo = 20
-                If m_options(3, 5) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_importance) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Importance. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Importance. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Importance <> duplicatedItem.Importance Then
@@ -139,7 +139,7 @@ Partial Public Class UC1
 
             If match Then
                 lastLineNo = 22
-                If m_options(3, 6) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_percentComplete) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.PercentComplete. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.PercentComplete. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.PercentComplete <> duplicatedItem.PercentComplete Then
@@ -154,7 +154,7 @@ Partial Public Class UC1
 
             If match Then
                 lastLineNo = 24
-                If m_options(3, 7) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_owner) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Owner. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Owner. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Owner <> duplicatedItem.Owner Then
@@ -170,7 +170,7 @@ Partial Public Class UC1
 
             If match Then
                 lastLineNo = 26
-                If m_options(3, 8) = "True" Then
+                If m_options(m_tasksIndex, m_taskOption_body) = "True" Then
                     ' The 182 to 189 markers show which body step failed: reading item, stripping
                     ' it, reading the duplicate, stripping it, or comparing.
                     lastLineNo = 182
@@ -289,7 +289,7 @@ ErrHandler:
 
             If match Then
                 lastLineNo = 12
-                If m_options(4, 1) = "True" Then
+                If m_options(m_notesIndex, m_noteOption_subject) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Subject <> duplicatedItem.Subject Then
@@ -306,7 +306,7 @@ ErrHandler:
                 ' This reuses marker 12, so an error in the color test reports the same marker as
                 ' the subject test.
                 lastLineNo = 12
-                If m_options(4, 2) = "True" Then
+                If m_options(m_notesIndex, m_noteOption_color) = "True" Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Color. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Color. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Color <> duplicatedItem.Color Then
@@ -321,7 +321,7 @@ ErrHandler:
 
             If match Then
                 lastLineNo = 26
-                If m_options(4, 3) = "True" Then
+                If m_options(m_notesIndex, m_noteOption_body) = "True" Then
                     ' Body sub-steps use the same 182 to 189 markers as in the task comparison.
                     lastLineNo = 182
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.body. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
