@@ -250,13 +250,11 @@ Err_cmdDuplicatesFolder_Click:
         Dim myApplication As Outlook.Application = CType(m_host.OutlookApplication, Outlook.Application)
         Dim myResult As Boolean
         Dim myExtendedMAPI As New ElnetoShared.CExtendedMAPIProperties
-        Dim myCaption As String = ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(111))
+        Dim myCaption As String = ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 111)
         ' Caption string 111 is shared with the across-folders picker.
         myResult = myExtendedMAPI.PickOutlookFolders(myApplication, True, m_duplicatesFolderList(myTab), myCaption, "")
 
         If myResult Then
-            Dim myDic As Dictionary(Of String, ElnetoShared.CFolder)
-            myDic = m_duplicatesFolderList(myTab)
             Dim myList As C1.Win.C1List.C1List = Nothing
 
             If myTab = m_emailIndex Then
@@ -280,13 +278,10 @@ Err_cmdDuplicatesFolder_Click:
             myList.ClearItems()
 
 
-            ' The displayed names come from the array entry as it stands after the picker
-            ' returns, not from a local copy.
             For Each kvp As KeyValuePair(Of String, ElnetoShared.CFolder) In m_duplicatesFolderList(myTab)
                 myList.AddItem(kvp.Value.Name)
             Next
 
-            myDic = Nothing
             SetDirty()
         End If
 
@@ -356,7 +351,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
         'choose a folder in which to look for duplicates
         Dim myApplication As Outlook.Application = CType(m_host.OutlookApplication, Outlook.Application)
         Dim myExtendedMAPI As New ElnetoShared.CExtendedMAPIProperties
-        Dim myCaption As String = ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(111))
+        Dim myCaption As String = ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 111)
         ' As with the per-tab picker, lstAcrossFolderName is refilled from
         ' m_duplicatesAcrossFolderList only when this returns True.
         Dim myResult As Boolean = myExtendedMAPI.PickOutlookFolders(myApplication, True, m_duplicatesAcrossFolderList, myCaption, "")
@@ -450,7 +445,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olMailItem Then
                     ' The warning is string 84, then the folder name, then a type-specific
                     ' string, with string 85 as the caption.
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(86)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 86), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing
@@ -460,7 +455,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 End If
             ElseIf myTab = m_contactsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olContactItem Then
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(87)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 87), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing
@@ -470,7 +465,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 End If
             ElseIf myTab = m_appointmentsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olAppointmentItem Then
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(88)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 88), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing
@@ -480,7 +475,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 End If
             ElseIf myTab = m_tasksIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olTaskItem Then
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(127)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 127), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing
@@ -490,7 +485,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 End If
             ElseIf myTab = m_notesIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olNoteItem Then
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(128)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 128), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing
@@ -500,7 +495,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 End If
             ElseIf myTab = m_journalsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olJournalItem Then
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(129)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 129), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing
@@ -510,7 +505,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 End If
             ElseIf myTab = m_postsIndex Then
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olPostItem Then
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(130)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 130), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing
@@ -522,7 +517,7 @@ Err_cmdAcrossDuplicatesFolder_Click:
                 ' Tab 7 checks for mail items, the same as tab 0, but uses its own message
                 ' string, 131.
                 If myFolder.DefaultItemType <> Outlook.OlItemType.olMailItem Then
-                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(84)) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(131)), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, CStr(85)))
+                    Dim myResult As MsgBoxResult = MsgBox(ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 84) & myFolder.Name & ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 131), MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, ElnetoShared.CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 85))
                     If myResult = MsgBoxResult.No Then
                         myFolder = Nothing
                         myNameSpace = Nothing

@@ -385,7 +385,7 @@ Partial Public Class UC1
 local_err:
         ' The message shows the last lineNumber reached and Err.Description. The run button is
         ' re-enabled, and Err.Clear then resets the error state before the method returns.
-        CYSUtil.YSUtil_MsgBox("Error occurred at line " & lineNumber & ".  Reason: " & Err.Description, CType(0, MsgBoxResult), m_section & ".DeleteDuplicates")
+        CYSUtil.YSUtil_MsgBox("Error occurred at line " & lineNumber & ".  Reason: " & Err.Description, MsgBoxStyle.OkOnly, m_section & ".DeleteDuplicates")
         deleteBtn.Text = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 97)
         deleteBtn.Enabled = True
 

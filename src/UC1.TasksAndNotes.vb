@@ -28,7 +28,6 @@ Partial Public Class UC1
         On Error GoTo ErrHandler
 
         Const PROC_NAME As String = "TaskEliminateDuplicate"
-        Dim sKey As String
         Dim match As Boolean
         ' Progress marker shown in the error message. The handler adds the subject only when this
         ' is 11 or more, so failures before the first field test report types only.
@@ -37,7 +36,6 @@ Partial Public Class UC1
         Dim bodyDup As String
         Dim bodyItem As String
         Dim iSecondsApart As Long
-        Dim compareStr As String
 
         ' This is a destructive module, setups are not supported - so can
         ' pass inDemo == True for all cases.
@@ -47,11 +45,9 @@ Partial Public Class UC1
         If CYSUtil.OutlookTypeName(item) = "TaskItem" And CYSUtil.OutlookTypeName(duplicatedItem) = "TaskItem" Then
             ' These reads happen while lastLineNo is still 0, so an error here is reported without
             ' the subject.
-            compareStr = "Comparing tasks: " & vbNewLine & _
+            WriteToLog("CompareTasks", "Comparing tasks: " & vbNewLine & _
                 "Due Date: " & duplicatedItem.DueDate & " Subject: " & duplicatedItem.Subject & vbNewLine & _
-                "Due Date: " & item.DueDate & " Subject: " & item.Subject
-            sKey = "CompareTasks"
-            WriteToLog(sKey, compareStr)
+                "Due Date: " & item.DueDate & " Subject: " & item.Subject)
 
             ' Each test below runs only while this is True. The first mismatch stops further reads
             ' and is the only difference logged.
@@ -65,9 +61,7 @@ Partial Public Class UC1
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Subject <> duplicatedItem.Subject Then
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "Subjects are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "Subjects are different")
 
                     End If
                 End If
@@ -80,9 +74,7 @@ Partial Public Class UC1
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.DueDate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.DueDate <> duplicatedItem.DueDate Then
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "DueDates are different: " & item.DueDate & "; " & duplicatedItem.DueDate
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "DueDates are different: " & item.DueDate & "; " & duplicatedItem.DueDate)
                     End If
                 End If
             End If
@@ -99,9 +91,7 @@ Partial Public Class UC1
                     ' tolerance of 60. The order of the two items does not matter because of Abs.
                     If iSecondsApart > m_compareWithinSeconds Then
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "StartDates are different: " & item.StartDate & "; " & duplicatedItem.StartDate
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "StartDates are different: " & item.StartDate & "; " & duplicatedItem.StartDate)
 
                     End If
                 End If
@@ -114,9 +104,7 @@ Partial Public Class UC1
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Status. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Status <> duplicatedItem.Status Then
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "Statuses are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "Statuses are different")
 
                     End If
                 End If
@@ -129,9 +117,7 @@ Partial Public Class UC1
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Importance. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Importance <> duplicatedItem.Importance Then
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "Importance are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "Importance are different")
 
                     End If
                 End If
@@ -144,9 +130,7 @@ Partial Public Class UC1
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.PercentComplete. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.PercentComplete <> duplicatedItem.PercentComplete Then
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "PercentCompletes are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "PercentCompletes are different")
 
                     End If
                 End If
@@ -159,9 +143,7 @@ Partial Public Class UC1
                     'UPGRADE_WARNING: Couldn't resolve default property of object item.Owner. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Owner <> duplicatedItem.Owner Then
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "Owners are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "Owners are different")
 
                     End If
                 End If
@@ -188,9 +170,7 @@ Partial Public Class UC1
                     lastLineNo = 189
                     If bodyItem <> bodyDup Then  ' Cannot compare styled strings
                         match = False
-                        sKey = "CompareTasks"
-                        compareStr = "Bodies are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareTasks", "Bodies are different")
 
                     End If
                 End If
@@ -207,10 +187,8 @@ Partial Public Class UC1
             End If
         Else
             ' Pairs that are not both tasks are only logged and return 0. Nothing is removed.
-            sKey = "CompareTask"
-            compareStr = "Incorrect types passed in: " & CYSUtil.OutlookTypeName(item) & " and " _
-                    & CYSUtil.OutlookTypeName(duplicatedItem)
-            WriteToLog(sKey, compareStr)
+            WriteToLog("CompareTask", "Incorrect types passed in: " & CYSUtil.OutlookTypeName(item) & " and " _
+                    & CYSUtil.OutlookTypeName(duplicatedItem))
 
         End If
 
@@ -262,13 +240,11 @@ ErrHandler:
         On Error GoTo ErrHandler
 
         Const PROC_NAME As String = "NoteEliminateDuplicate"
-        Dim sKey As String
         Dim match As Boolean
         Dim lastLineNo As Integer
         Dim errStr As String
         Dim bodyDup As String
         Dim bodyItem As String
-        Dim compareStr As String
 
         ' This is a destructive module, setups are not supported - so can
         ' pass inDemo == True for all cases.
@@ -277,11 +253,9 @@ ErrHandler:
         'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         If CYSUtil.OutlookTypeName(item) = "NoteItem" And CYSUtil.OutlookTypeName(duplicatedItem) = "NoteItem" Then
             ' Read while lastLineNo is 0, so an error here is reported without the subject.
-            compareStr = "Comparing Notes: " & vbNewLine & _
+            WriteToLog("CompareNotes", "Comparing Notes: " & vbNewLine & _
                 "Subject: " & duplicatedItem.Subject & vbNewLine & _
-                "Subject: " & item.Subject
-            sKey = "CompareNotes"
-            WriteToLog(sKey, compareStr)
+                "Subject: " & item.Subject)
 
             ' The tests short-circuit. After the first mismatch the later fields are not read, and
             ' only that one difference is logged.
@@ -294,9 +268,7 @@ ErrHandler:
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Subject. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Subject <> duplicatedItem.Subject Then
                         match = False
-                        sKey = "CompareNotes"
-                        compareStr = "Subjects are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareNotes", "Subjects are different")
 
                     End If
                 End If
@@ -311,9 +283,7 @@ ErrHandler:
                     'UPGRADE_WARNING: Couldn't resolve default property of object duplicatedItem.Color. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If item.Color <> duplicatedItem.Color Then
                         match = False
-                        sKey = "CompareNotes"
-                        compareStr = "Colors are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareNotes", "Colors are different")
 
                     End If
                 End If
@@ -337,9 +307,7 @@ ErrHandler:
                     lastLineNo = 189
                     If bodyItem <> bodyDup Then  ' Cannot compare styled strings
                         match = False
-                        sKey = "CompareNotes"
-                        compareStr = "Bodies are different"
-                        WriteToLog(sKey, compareStr)
+                        WriteToLog("CompareNotes", "Bodies are different")
 
                     End If
                 End If
@@ -356,10 +324,8 @@ ErrHandler:
             End If
         Else
             ' Mismatched or non-note items are logged and left in place.
-            sKey = "CompareNote"
-            compareStr = "Incorrect types passed in: " & CYSUtil.OutlookTypeName(item) & " and " _
-                    & CYSUtil.OutlookTypeName(duplicatedItem)
-            WriteToLog(sKey, compareStr)
+            WriteToLog("CompareNote", "Incorrect types passed in: " & CYSUtil.OutlookTypeName(item) & " and " _
+                    & CYSUtil.OutlookTypeName(duplicatedItem))
 
         End If
 
