@@ -19,7 +19,7 @@ Partial Public Class UC1
     Dim duplicate As Boolean
     Dim lineNumber As Integer
     Dim body1, body2 As String
-    Dim numMinutes As Integer
+    Dim numSeconds As Integer
 
     If (CYSUtil.OutlookTypeName(item) = "JournalItem") And CYSUtil.OutlookTypeName(duplicatedItem) = "JournalItem" Then
       WriteToLog("CompareJournals", "Comparing Journals: " & vbNewLine & "Subject: " & duplicatedItem.Subject & vbNewLine & "Subject: " & item.Subject)
@@ -88,8 +88,8 @@ Partial Public Class UC1
           ' This is the absolute gap in seconds. For example, starts of 10:00:00 and 10:00:45 with
           ' a tolerance of 60 give 45, so they still match. A gap equal to the tolerance also
           ' matches.
-          numMinutes = Math.Abs(DateDiff(DateInterval.Second, CDate(item.Start), CDate(duplicatedItem.Start)))
-          If (numMinutes > m_compareWithinSeconds) Then
+          numSeconds = Math.Abs(DateDiff(DateInterval.Second, CDate(item.Start), CDate(duplicatedItem.Start)))
+          If (numSeconds > m_compareWithinSeconds) Then
             duplicate = False
             WriteToLog("CompareJournals", "Start times are different: " & item.Start & "; " & duplicatedItem.Start)
           End If
@@ -99,8 +99,8 @@ Partial Public Class UC1
       If duplicate Then
         lineNumber = 36
         If m_options(m_journalsIndex, m_journalOption_end) = "True" Then ' compare end
-          numMinutes = Math.Abs(DateDiff(DateInterval.Second, CDate(item.End), CDate(duplicatedItem.End)))
-          If (numMinutes > m_compareWithinSeconds) Then
+          numSeconds = Math.Abs(DateDiff(DateInterval.Second, CDate(item.End), CDate(duplicatedItem.End)))
+          If (numSeconds > m_compareWithinSeconds) Then
             duplicate = False
             WriteToLog("CompareJournals", "End times are different: " & item.End & "; " & duplicatedItem.End)
           End If

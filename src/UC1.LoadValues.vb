@@ -77,13 +77,13 @@ Partial Public Class UC1
         ' m_moveToFolderList, not in the box.
         txtMoveTo1.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "MoveToFolderName", "")
 
-        Dim lServerFlag As Boolean
+        Dim duplicatesDelete As Boolean
         ' The saved string is converted to Boolean on assignment. A value that cannot convert ends
         ' the load through the handler. A missing value means delete.
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "DuplicatesDelete", "True")
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEmailEliminator", "DuplicatesDelete", "True")
         ' Setting both buttons in each branch leaves exactly one chosen, whatever the controls
         ' held before.
-        If lServerFlag = True Then
+        If duplicatesDelete = True Then
             optDelete1.Checked = True
             optMove1.Checked = False
         Else
@@ -160,8 +160,8 @@ Partial Public Class UC1
         oCFolder = Nothing
         txtMoveTo2.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "MoveToFolderName", "")
 
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "DuplicatesDelete", "True")
-        If lServerFlag = True Then
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateContactsEliminator", "DuplicatesDelete", "True")
+        If duplicatesDelete = True Then
             optDelete2.Checked = True
         Else
             optMove2.Checked = True
@@ -249,8 +249,8 @@ Partial Public Class UC1
         oCFolder = Nothing
         txtMoveTo3.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "MoveToFolderName", "")
 
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "DuplicatesDelete", "True")
-        If lServerFlag = True Then
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateAppointmentsEliminator", "DuplicatesDelete", "True")
+        If duplicatesDelete = True Then
             optDelete3.Checked = True
         Else
             optMove3.Checked = True
@@ -318,8 +318,8 @@ Partial Public Class UC1
         oCFolder = Nothing
         txtMoveTo4.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "MoveToFolderName", "")
 
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "DuplicatesDelete", "True")
-        If lServerFlag = True Then
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorTasks", "DuplicatesDelete", "True")
+        If duplicatesDelete = True Then
             optDelete4.Checked = True
         Else
             optMove4.Checked = True
@@ -388,8 +388,8 @@ Partial Public Class UC1
         oCFolder = Nothing
         txtMoveTo5.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "MoveToFolderName", "")
 
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "DuplicatesDelete", "True")
-        If lServerFlag = True Then
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorNotes", "DuplicatesDelete", "True")
+        If duplicatesDelete = True Then
             optDelete5.Checked = True
         Else
             optMove5.Checked = True
@@ -437,8 +437,8 @@ Partial Public Class UC1
         oCFolder = Nothing
         txtMoveTo6.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "MoveToFolderName", "")
 
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "DuplicatesDelete", "True")
-        If lServerFlag = True Then
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorJournals", "DuplicatesDelete", "True")
+        If duplicatesDelete = True Then
             optDelete6.Checked = True
         Else
             optMove6.Checked = True
@@ -502,8 +502,8 @@ Partial Public Class UC1
         oCFolder = Nothing
         txtMoveTo7.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "MoveToFolderName", "")
 
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "DuplicatesDelete", "True")
-        If lServerFlag = True Then
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorPosts", "DuplicatesDelete", "True")
+        If duplicatesDelete = True Then
             optDelete7.Checked = True
             optMove7.Checked = False
         Else
@@ -596,8 +596,8 @@ Partial Public Class UC1
         oCFolder = Nothing
         txtMoveTo8.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "MoveToFolderName", "")
 
-        lServerFlag = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "DuplicatesDelete", "True")
-        If lServerFlag = True Then
+        duplicatesDelete = GetSetting(CYSUtil.YSUtil_GetAppTitle, "DuplicateEliminatorAcross", "DuplicatesDelete", "True")
+        If duplicatesDelete = True Then
             optDelete8.Checked = True
             optMove8.Checked = False
         Else
